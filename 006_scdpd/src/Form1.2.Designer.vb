@@ -1,0 +1,61 @@
+Partial Class Form1
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents pnlBase As System.Windows.Forms.Panel
+    Friend WithEvents Label4 As System.Windows.Forms.Label
+    Friend WithEvents lblGrpNoInfo As System.Windows.Forms.Label
+    Friend WithEvents lblDownInfo As System.Windows.Forms.Label
+    Friend WithEvents ttpMain As System.Windows.Forms.ToolTip
+    Friend WithEvents lblAlarm As System.Windows.Forms.Label
+    Friend WithEvents btnSave As System.Windows.Forms.Button
+    Friend WithEvents cbxAutoPowerOff As System.Windows.Forms.CheckBox
+    Friend WithEvents stsStrip As System.Windows.Forms.StatusStrip
+    Friend WithEvents tspLblMessage As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents tspLblCountDown As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents tmrPowerOff As System.Windows.Forms.Timer
+    Friend WithEvents bwtAudit As System.ComponentModel.BackgroundWorker
+    Friend WithEvents btnSoundConfig As System.Windows.Forms.Button
+    Friend WithEvents tspProgress As System.Windows.Forms.ToolStripProgressBar
+    Friend WithEvents tspLblBattery As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents btnReadme As System.Windows.Forms.Button
+    Friend WithEvents btnReset As System.Windows.Forms.Button
+    Friend WithEvents pnlConfig As System.Windows.Forms.Panel
+    Friend WithEvents cbxAutoUpdate As System.Windows.Forms.CheckBox
+    Friend WithEvents btnRemoteConfig As System.Windows.Forms.Button
+    Friend WithEvents bwtMail As System.ComponentModel.BackgroundWorker
+    Friend WithEvents btnDBManage As System.Windows.Forms.Button
+    Friend WithEvents btnPowerSync As System.Windows.Forms.Button
+    Friend WithEvents lblPowerLimit As System.Windows.Forms.Label
+    Friend WithEvents btnSize As System.Windows.Forms.Button
+    Friend WithEvents pnlInfomation As System.Windows.Forms.Panel
+    Friend WithEvents lblL5 As System.Windows.Forms.Label
+    Friend WithEvents lblL4 As System.Windows.Forms.Label
+    Friend WithEvents lblL3 As System.Windows.Forms.Label
+    Friend WithEvents lblL2 As System.Windows.Forms.Label
+    Friend WithEvents lblL1 As System.Windows.Forms.Label
+    Friend WithEvents GroupBox1 As System.Windows.Forms.GroupBox
+    Friend WithEvents rdoDirect As System.Windows.Forms.RadioButton
+    Friend WithEvents rdoList As System.Windows.Forms.RadioButton
+    Friend WithEvents grpList As System.Windows.Forms.GroupBox
+    Friend WithEvents Label2 As System.Windows.Forms.Label
+    Friend WithEvents Label3 As System.Windows.Forms.Label
+    Friend WithEvents ecmbCity As GarvaNex.Common.TcUserControl.ExComboBox
+    Friend WithEvents ecmbCom As GarvaNex.Common.TcUserControl.ExComboBox
+    Friend WithEvents grpDirect As System.Windows.Forms.GroupBox
+    Friend WithEvents lblNoArea As System.Windows.Forms.Label
+    Friend WithEvents lbxList As System.Windows.Forms.ListBox
+    Friend WithEvents txtSrchWord As System.Windows.Forms.TextBox
+    Friend WithEvents btnSrch As System.Windows.Forms.Button
+    Friend WithEvents Label5 As System.Windows.Forms.Label
+    Friend WithEvents dtpDay As System.Windows.Forms.DateTimePicker
+    Friend WithEvents ecmbKen As GarvaNex.Common.TcUserControl.ExComboBox
+    Friend WithEvents Label1 As System.Windows.Forms.Label
+    Friend WithEvents Label7 As System.Windows.Forms.Label
+    Friend WithEvents ecmbStreet As GarvaNex.Common.TcUserControl.ExComboBox
+    Friend WithEvents btnSrchClear As System.Windows.Forms.Button
+    Friend WithEvents btnInfomation As System.Windows.Forms.Button
+    Friend WithEvents btnPeekShift As System.Windows.Forms.Button
+    Friend WithEvents nfiKeitei As System.Windows.Forms.NotifyIcon
+    Friend WithEvents cmsIcon As System.Windows.Forms.ContextMenuStrip
+
+End Class
