@@ -21,5 +21,5 @@ Public Interface IF_EncString
     ''' <param name="mode">暗号化方式を指定してください。</param>
     ''' <param name="key">暗号化技術キーワードを使用したい場合に指定してください</param>
     ''' <returns>暗号化文字列</returns>
-    Function EncString(src As String, ByVal mode As C_Encrypter.EncModeType, Optional key As String = "ENCRYPTION_KEY_PLACEHOLDER") As String
+    Function EncString(src As String, ByVal mode As C_Encrypter.EncModeType, Optional key As String = C_Encrypter.DEFAULTKEY) As String
 End Interface
