@@ -138,6 +138,13 @@ Public Class TcDbClassLite
 		SDF         'SQL Ce
 		OLEDB_XLS
 		OLEDB_CSV
+		SQLCE = SDF
+		FILE_MOBILE = SDF
+		SQLSERVERCE_SDF = SDF
+		GENERAL = SDF
+		CORE = SDF
+		SDF_TABLE = SDF
+		CSV = OLEDB_CSV
 	End Enum
 	'Transaction Types
 	Public Enum TRN_TYPE
@@ -147,6 +154,12 @@ Public Class TcDbClassLite
 		''' </summary>
 		NORMAL
 		AUTO
+		NONE = NORMAL
+		SD = NORMAL
+		MAIN = NORMAL
+		[NOTHING] = NORMAL
+		NEW_SC = NORMAL
+		CREATE = NORMAL
 	End Enum
 
 

@@ -319,8 +319,8 @@ Public Class C_PowerConfig
     ''' <summary>
     ''' Only the major and minor version are checked, so values within a group cannot be told
     ''' apart: XP and Server2003 both match 5.1 and 5.2, and Vista, Seven, Server2008 and
-    ''' Server2008R2 all match 6.0 and 6.1. Version 6.2 and later match nothing, so every caller
-    ''' falls into its unsupported branch.
+    ''' Server2008R2 all match 6.0 and 6.1. WinX86 is 32-bit XP (5.1), Win8 is 6.2, Win81 is 6.3
+    ''' and Win8plus is 10 and later; the other functions here branch only for XP through 2008R2.
     ''' </summary>
     Public Shared Function IsWindows(ByVal type As OSName) As Boolean
         Dim os As OperatingSystem
@@ -361,6 +361,14 @@ Public Class C_PowerConfig
                         Case Else
                             Return False
                     End Select
+                Case OSName.WinX86
+                    Return os.Platform = PlatformID.Win32NT AndAlso os.Version.Major = 5 AndAlso os.Version.Minor = 1
+                Case OSName.Win8
+                    Return os.Platform = PlatformID.Win32NT AndAlso os.Version.Major = 6 AndAlso os.Version.Minor = 2
+                Case OSName.Win81
+                    Return os.Platform = PlatformID.Win32NT AndAlso os.Version.Major = 6 AndAlso os.Version.Minor = 3
+                Case OSName.Win8plus
+                    Return os.Platform = PlatformID.Win32NT AndAlso os.Version.Major >= 10
                 Case Else
                     Return False
             End Select
@@ -384,6 +392,10 @@ Public Class C_PowerConfig
         Server2003 = 3
         Server2008 = 4
         Server2008R2 = 5
+        WinX86 = 6
+        Win8 = 7
+        Win81 = 8
+        Win8plus = 9
     End Enum
 
 End Class
