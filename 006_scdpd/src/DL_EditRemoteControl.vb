@@ -51,7 +51,7 @@ Public Class DL_EditRemoteControl
 
             ' The check uses trimmed text, so a password of only spaces is stored as empty.
             If Null2Space(txtPass.Text.Trim) <> "" Then
-                My.Settings.受信メールサーバパスワード = CStr(IIf(cbxIsEncrypt.Checked, C_EncDec.EncryptString(txtPass.Text.Trim, "ENCRYPTION_KEY_PLACEHOLDER", C_EncDec.EDMODE.RIJN), txtPass.Text))
+                My.Settings.受信メールサーバパスワード = CStr(IIf(cbxIsEncrypt.Checked, C_EncDec.EncryptString(txtPass.Text.Trim, "ENCRYPTION_KEY_PLACEHOLDER", C_EncDec.EDMODE.AES), txtPass.Text))
             Else
                 My.Settings.受信メールサーバパスワード = ""
             End If
@@ -99,7 +99,7 @@ Public Class DL_EditRemoteControl
                 If My.Settings.パスワード暗号化 Then
                     ' The stored text is decrypted only when the flag says so. OK always saves the
                     ' flag and the password together.
-                    txtPass.Text = C_EncDec.DecryptString(My.Settings.受信メールサーバパスワード, "ENCRYPTION_KEY_PLACEHOLDER", C_EncDec.EDMODE.RIJN)
+                    txtPass.Text = C_EncDec.DecryptString(My.Settings.受信メールサーバパスワード, "ENCRYPTION_KEY_PLACEHOLDER", C_EncDec.EDMODE.AES)
                 Else
                     txtPass.Text = My.Settings.受信メールサーバパスワード
                 End If

@@ -69,8 +69,8 @@ Public Class DL_Location
 
         Try
             _con = New GarvaNex.Common.TcDbClassLite()
-            _con.Password = GL_DBPASS
-            _con.FileFullPath = GL_DATAPATH & "DB_KEIKAKUTEIDEN.sdf" ' "\Data\DB_KEIKAKUTEIDEN.sdf"
+            _con.Password = DBPASS
+            _con.FileFullPath = DBFILEPATH ' "\Data\DB_KEIKAKUTEIDEN.sdf"
             _con.NewConnection("", "M_LOCATION")
 
             _ds = New DataSet()

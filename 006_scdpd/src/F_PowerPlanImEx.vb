@@ -14,11 +14,11 @@ Public Class F_PowerPlanImEx
             ' Vista and 32-bit systems use the SamplePlanXP file, and Windows 7 through 8.1 use
             ' SamplePowerSavePlan. On any other version the path stays empty, File.Exists returns
             ' False, and the "missing or broken" message is shown instead.
-            If C_PowerConfig.IsWindows(C_PowerConfig.OSName.WinVista) Or C_PowerConfig.IsWindows(C_PowerConfig.OSName.WinX86) Then
+            If C_PowerConfig.IsWindows(C_PowerConfig.OSName.Vista) Or C_PowerConfig.IsWindows(C_PowerConfig.OSName.WinX86) Then
                 ' The path is built from the process working directory, not the executable's
                 ' folder, so launching from another directory makes the sample look missing.
                 SampleFilePath = IO.Path.Combine(System.Environment.CurrentDirectory, "SamplePlanXP")
-            ElseIf (C_PowerConfig.IsWindows(C_PowerConfig.OSName.Win7) Or _
+            ElseIf (C_PowerConfig.IsWindows(C_PowerConfig.OSName.Seven) Or _
                  C_PowerConfig.IsWindows(C_PowerConfig.OSName.Win8) Or _
                  C_PowerConfig.IsWindows(C_PowerConfig.OSName.Win8plus) Or _
                  C_PowerConfig.IsWindows(C_PowerConfig.OSName.Win81)) Then

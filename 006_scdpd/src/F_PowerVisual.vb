@@ -259,6 +259,11 @@ Public Class F_PowerVisual
         End If
     End Sub
 
+    Private Sub btnMovePoint_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+        ' The press point in button coordinates, the offset that MouseMove keeps.
+        mpoint = New Point(e.X, e.Y)
+    End Sub
+
 #Region "const1時間イベント"
 
     '//処理を開始するときに発生する

@@ -364,7 +364,7 @@ Partial Public Class Form1
             _Acount = My.Settings.受信アカウント
 
             If My.Settings.パスワード暗号化 Then
-                _Password = C_EncDec.DecryptString(My.Settings.受信メールサーバパスワード, "<ENCRYPTION_KEY>", C_EncDec.EDMODE.NORMAL)
+                _Password = C_EncDec.DecryptString(My.Settings.受信メールサーバパスワード, "ENCRYPTION_KEY_PLACEHOLDER", C_EncDec.EDMODE.AES)
             Else
                 _Password = My.Settings.受信メールサーバパスワード
             End If

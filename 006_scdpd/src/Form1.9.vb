@@ -46,7 +46,7 @@ Partial Public Class Form1
             If tm_header.Length > 1000 Then
                 tm_header = tm_header.Substring(0, 999)
             End If
-            Dim tm_DateTime As DateTime = Now
+            Dim tm_DateTime As Date = Now
             ' SQLの作成
             Dim strSQL As String = _
                 "INSERT INTO T_MAILLOG (TM_ID,TM_FROM,TM_SUBJECT,TM_HEADER,TM_RCV_DATETIME) VALUES(" & _
@@ -537,10 +537,10 @@ Partial Public Class Form1
             If Me._PeekTimerMode = TIMER_MODE.WAIT_BEGIN Then
                 Dim pcid As C_PowerInfo.PowerCorpID = _
                 M_Comon.IDConvertMy2Class(My.Settings.でんき予報対象電力会社ID)
-                Dim thistime As DateTime = Now()
+                Dim thistime As Date = Now()
                 Dim PeekStartTime As Integer = C_ValueConverter.Null2Int0(_pi.GetMaxTimeZoneStartTime(pcid))
                 Dim PeekFinishTime As Integer = C_ValueConverter.Null2Int0(_pi.GetMaxTimeZoneEndTime(pcid))
-                Dim PeekFinishTimeDetail As New DateTime( _
+                Dim PeekFinishTimeDetail As New Date( _
                     Now().Year, Now().Month, Now.Day, _
                     PeekFinishTime, _
                     0, _
