@@ -36,6 +36,22 @@ namespace DRADETEC
 		private static string AddressPattern = @"^([_MAS_]+(\.[_MAS_]+)*|_MASQ_)@[\w-]+(\.[\w-]+)+";
 
 		/// <summary>
+		/// "名前: 値" の形の行を最初の区切り文字で分けます。値の先頭の空白は除きます。区切り文字がなければ値は空です。
+		/// </summary>
+		internal static void SplitPair(ref string line, char separator, out string name, out string value)
+		{
+			int index = line.IndexOf(separator);
+			if (index < 0)
+			{
+				name = line.Trim();
+				value = string.Empty;
+				return;
+			}
+			name = line.Substring(0, index).Trim();
+			value = line.Substring(index + 1).TrimStart(' ', '\t');
+		}
+
+		/// <summary>
 		/// 初期化処理を行います。
 		/// </summary>
 		static MailConstants()

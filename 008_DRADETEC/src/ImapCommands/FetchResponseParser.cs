@@ -48,6 +48,23 @@ namespace ImapCommands
 			return imas.ToArray();
 		}
 
+		/// <summary>
+		/// 応答にある EXISTS と FLAGS(メールボックスで使えるフラグ)をメールボックスに反映します。
+		/// </summary>
+		public static void Parse(string Message, DRADETEC.Net.Mailbox mailbox)
+		{
+			foreach (Match exists in Regex.Matches(Message, @"\* (?<num>[\d]+) EXISTS"))
+			{
+				mailbox.ExistsCount = int.Parse(exists.Groups["num"].Value);
+			}
+			Match flags = Regex.Match(Message, @"\* FLAGS \((?<flags>[^)]*)\)");
+			if (flags.Success)
+			{
+				// Only keywords are kept; system flags start with a backslash.
+				mailbox.CustomFlags = Array.FindAll(flags.Groups["flags"].Value.Split(' '), f => f.Length != 0 && !f.StartsWith("\\"));
+			}
+		}
+
 		public class FetchRecord
 		{
 			public int Number;

@@ -22,6 +22,22 @@ namespace ImapCommands
 			item_flags = flags;
 			item_stream = stream;
 		}
+
+		protected override void ExecuteCommand()
+		{
+			// The message goes as a literal after the server's "+" continuation request.
+			ResponseFilter = response => response.StartsWith("+");
+			string response = Exchange(string.Format("APPEND {0} ({1}) {{{2}}}", Quote(item_mailbox.EncodeName), String.Join(" ", item_flags), item_stream.Length - item_stream.Position));
+			if (Failed || !response.StartsWith("+"))
+			{
+				Failed = true;
+				return;
+			}
+			ResponseFilter = null;
+			WriteData(item_stream);
+			Done = true;
+			Exchange(String.Empty);
+		}
 	}
 
 	//SELECT
@@ -37,6 +53,12 @@ namespace ImapCommands
 		{
 			item_mailbox = mailbox;
 		}
+
+		protected override void ExecuteCommand()
+		{
+			string response = Exchange("SUBSCRIBE " + Quote(item_mailbox.EncodeName));
+			Failed = Failed || response == null;
+		}
 	}
 
 	//UNSELECT
@@ -48,6 +70,12 @@ namespace ImapCommands
 			: base(false, true)
 		{
 			item_mailbox = mailbox;
+		}
+
+		protected override void ExecuteCommand()
+		{
+			string response = Exchange("UNSUBSCRIBE " + Quote(item_mailbox.EncodeName));
+			Failed = Failed || response == null;
 		}
 	}
 }

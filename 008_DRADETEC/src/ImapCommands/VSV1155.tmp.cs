@@ -17,6 +17,29 @@ namespace ImapCommands
         {
             RaiseResponse(args);
         }
+        protected override void ExecuteCommand()
+        {
+            // The commands run in order on the same stream; the first failure ends the group.
+            foreach (DataCommandBase command in commands)
+            {
+                command.MessageSent += new DRADETEC.Net.MessageSendHandler(ForwardMessage);
+                command.MessageReceived += new DRADETEC.Net.MessageReceiveHandler(ForwardResponse);
+                try
+                {
+                    command.Run(commandTransmitter, TimeoutSeconds);
+                }
+                finally
+                {
+                    command.MessageSent -= new DRADETEC.Net.MessageSendHandler(ForwardMessage);
+                    command.MessageReceived -= new DRADETEC.Net.MessageReceiveHandler(ForwardResponse);
+                }
+                if (command.IsFailed)
+                {
+                    Failed = true;
+                    return;
+                }
+            }
+        }
     }
     internal class AppendCommand2 : DataCommandBase
     {
@@ -27,6 +50,11 @@ namespace ImapCommands
             this.mailbox = mailbox;
             this.message = message;
         }
+        protected override void ExecuteCommand()
+        {
+            string response = Exchange("RENAME " + Quote(mailbox.EncodeName) + " " + Quote(message));
+            Failed = Failed || response == null;
+        }
     }
     internal class SelectCommand2 : DataCommandBase
     {
@@ -34,6 +62,11 @@ namespace ImapCommands
         public SelectCommand2(DRADETEC.Net.Mailbox mailbox) : base(false, true)
         {
             this.mailbox = mailbox;
+        }
+        protected override void ExecuteCommand()
+        {
+            string response = Exchange("DELETE " + Quote(mailbox.EncodeName));
+            Failed = Failed || response == null;
         }
     }
 }
@@ -209,17 +242,17 @@ namespace DRADETEC.Transfer
         {
             return data;
         }
-        string ITransferEncoder.DecodeToString(byte[] data)
+        string ITransferEncoder.EncodeLines(byte[] data)
         {
             throw new System.Exception("未知のエンコード方式です");
         }
 
-        string ITransferEncoder.EncodeToString(byte[] data)
+        string ITransferEncoder.Encode(byte[] data)
         {
             throw new System.Exception("未知のエンコード方式です");
         }
 
-        byte[] ITransferEncoder.Encode(byte[] data)
+        byte[] ITransferEncoder.EncodeLinesToBytes(byte[] data)
         {
             throw new System.Exception("未知のエンコード方式です");
         }
@@ -480,6 +513,22 @@ namespace DRADETEC.Reader
 {
     internal class TextDecoder
     {
+        /// <summary>
+        /// Decodes bytes with the named charset; an unknown charset gives back the original word.
+        /// </summary>
+        internal static string Decode(string charset, byte[] bytes, string originalWord)
+        {
+            System.Text.Encoding encoding;
+            try
+            {
+                encoding = System.Text.Encoding.GetEncoding(charset);
+            }
+            catch (System.ArgumentException)
+            {
+                return originalWord;
+            }
+            return encoding.GetString(bytes);
+        }
     }
 }
 
@@ -1396,6 +1445,11 @@ namespace ImapCommands
     {
         private string greeting;
         public string Greeting {
+            get {
+                return greeting;
+            }
+        }
+        string App.Common.ILabeled.Line {
             get {
                 return greeting;
             }

@@ -26,6 +26,8 @@ namespace App.Common
 		public class ConnectionEventArgs
 		{
 			public bool Cancel;
+			public bool Complete;
+			public bool IsInterrupt;
 
 			public ConnectionEventArgs()
 			{

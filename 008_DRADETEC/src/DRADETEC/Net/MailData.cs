@@ -261,6 +261,36 @@ namespace DRADETEC.Net
         }
 
         /// <summary>
+        /// ヘッダをＰＯＰサーバから受信(TOP)
+        /// </summary>
+        public bool ReadHeader()
+        {
+            if (!this._PopClient.Connected) {
+                return false;
+            }
+
+            PopQueryCommand topCommand = new PopQueryCommand(this._Number, false);
+            topCommand.Completed += new EventHandler(TopCommand_ReceiveEnd);
+            this._PopClient.Session.SendCommand(topCommand, new MailConnection<PopCommandBase>.CommandCallback(ConnectionMessageReceive));
+            return !topCommand.IsFailed && this._Header != null;
+        }
+
+        /// <summary>
+        /// メール全体をＰＯＰサーバから受信(RETR)
+        /// </summary>
+        public bool ReadBody()
+        {
+            if (!this._PopClient.Connected) {
+                return false;
+            }
+
+            PopRetrCommand retrCommand = new PopRetrCommand(this._Number, this._HeaderLength, false);
+            retrCommand.Completed += new EventHandler(RetrCommand_ReceiveEnd);
+            this._PopClient.Session.SendCommand(retrCommand, new MailConnection<PopCommandBase>.CommandCallback(ConnectionMessageReceive));
+            return !retrCommand.IsFailed && this._Data != null;
+        }
+
+        /// <summary>
         /// ヘッダ受信のイベント
         /// </summary>
         private void TopCommand_HeaderDataReceive(object sender, DataReceiveArgs e)

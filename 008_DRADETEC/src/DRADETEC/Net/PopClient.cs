@@ -462,6 +462,28 @@ namespace DRADETEC.Net
         }
 
         /// <summary>
+        /// 切断(QUITで削除マークを確定し、次のConnectができる状態に戻す)
+        /// </summary>
+        public void Close()
+        {
+            lock (this._SyncRoot) {
+                this._Connected = false;
+                if (this._PopConnection == null) {
+                    return;
+                }
+
+                QuitCommand quitCommand = new QuitCommand(this._PopLogon, false);
+                // popConnection_End disconnects and clears the connection when QUIT has run.
+                quitCommand.End += new EventHandler(popConnection_End);
+                if (this._PopConnection.IsOpen) {
+                    this._PopConnection.Send(quitCommand);
+                } else {
+                    popConnection_End(quitCommand, EventArgs.Empty);
+                }
+            }
+        }
+
+        /// <summary>
         /// POPメッセージ送信
         /// </summary>
         private void popConnection_MessageSend(object sender, MessageArgs e)

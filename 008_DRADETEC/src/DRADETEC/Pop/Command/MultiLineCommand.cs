@@ -112,9 +112,7 @@ namespace DRADETEC.Pop.Command
 					if (Head[i] == 0x0A)
 					{
 
-						// Decodes the whole buffer, including bytes past resultLength, which may
-						// be stale.
-						string test = System.Text.Encoding.GetEncoding(50220).GetString(line);
+						string test = System.Text.Encoding.GetEncoding(50220).GetString(line, 0, resultLength);
 						this.NotifyMessage(new MessageArgs(test, MessageTypes.Receive));
 
 						// Any reply other than +OK ends the read with false. A line shorter than
