@@ -69,13 +69,12 @@ Public Class DradetecPopTests
             client.Close()
             Assert.Equal({"CAPA", "USER user", "PASS wrong", "QUIT"}, server.Commands)
 
-            ' A server without CAPA answers -ERR on one line; the client must not wait for a multi-line end.
+            ' A server without CAPA answers -ERR on one line; the client must not wait for a multi-line end
+            ' (it would time out and Connect would throw).
             server.CapaAnswer = "-ERR unknown command"
-            Dim watch As Stopwatch = Stopwatch.StartNew()
             client = NewClient(server, "secret")
             Assert.True(client.Connect())
             Assert.Single(client.MailDatas)
-            Assert.True(watch.Elapsed.TotalSeconds < 3)
             client.Close()
         End Using
     End Sub
