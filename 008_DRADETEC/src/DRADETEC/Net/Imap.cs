@@ -555,6 +555,44 @@ namespace DRADETEC.Net
 			return true;
 		}
 
+		/// <summary>
+		/// メールヘッダをIMAPサーバから受信します。
+		/// </summary>
+		public bool ReadHeader()
+		{
+			if(!this.Mailbox.Client.Connected) return false;
+
+			lock(lck)
+			{
+				ImapHeaderCommand fetch = new ImapHeaderCommand(this);
+				fetch.DataReceive += new DataReceiveHandler(HeaderCommand_DataReceive);
+				fetch.Loaded += new EventHandler(HeaderCommand_Loaded);
+				CompositeCommand compound = new CompositeCommand(false, false, new DataCommandBase[]{this.Mailbox.Client.Session.SelectMailbox(this.Mailbox), fetch});
+
+				this.Mailbox.Client.SendCommand(compound);
+				return !compound.IsFailed && item_header != null;
+			}
+		}
+
+		/// <summary>
+		/// メール全体をIMAPサーバから受信します。
+		/// </summary>
+		public bool ReadBody()
+		{
+			if(!this.Mailbox.Client.Connected) return false;
+
+			lock(lck)
+			{
+				ImapBodyCommand fetch = new ImapBodyCommand(this);
+				fetch.DataReceive += new DataReceiveHandler(BodyCommand_DataReceive);
+				fetch.Loaded += new EventHandler(BodyCommand_Loaded);
+				CompositeCommand compound = new CompositeCommand(false, false, new DataCommandBase[]{this.Mailbox.Client.Session.SelectMailbox(this.Mailbox), fetch});
+
+				this.Mailbox.Client.SendCommand(compound);
+				return !compound.IsFailed && item_data != null;
+			}
+		}
+
 		private void store_exec(Object sender, NetworkClientBase.ConnectionEventArgs e)
 		{
 			// Interrupts the command when the body is already cached, avoiding a repeat transfer.
