@@ -491,6 +491,8 @@ namespace DRADETEC.Reader.Header
                             break;
                         case "q":
                             decoder = new DRADETEC.Transfer.QuotedPrintableTransfer();
+                            // In a Q-encoded word '_' stands for a space (RFC 2047 4.2).
+                            text = text.Replace('_', ' ');
                             break;
                         default:
                             decoder = new DRADETEC.Transfer.UnknownEncoding();

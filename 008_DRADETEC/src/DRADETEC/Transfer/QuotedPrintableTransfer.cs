@@ -21,7 +21,7 @@ namespace DRADETEC.Transfer
 				if(data[i] == Mod)
 				{
 					//文字化け回避
-					if (data.Length <= i + 1 || (data[i + 1] == 0x0D) && data[i + 2] == 0x0A)
+					if (data.Length <= i + 2 || (data[i + 1] == 0x0D) && data[i + 2] == 0x0A)
 					{
 						resultLen--;
 					}
