@@ -99,6 +99,8 @@ namespace DRADETEC.Writer
             MemoryStream stream = new MemoryStream();
             // The writer is not disposed, since that would also close the stream being returned.
             StreamWriter writer = new StreamWriter(stream, Encoding.GetEncoding(MailWriter.BodyCharset));
+            // MIME lines end in CRLF on every platform (Mono on Linux would write a bare LF).
+            writer.NewLine = MailConstants.LineBreak;
 
             //必ずつけるべきもの
             writer.WriteLine("This is a multi-part message in MIME format.");
