@@ -274,12 +274,13 @@ Public Class ExcelToolV14
             Try
                 ' The timeout is 60000 ms. When overwrite is False and the local file already
                 ' exists, DownloadFile throws and this method returns False.
+                ' Mono's progress dialog for it fails to build its controls: there it runs without one.
                 My.Computer.Network.DownloadFile( _
                             file, _
                             Local, _
                             _UserName, _
                             _Password, _
-                            _IsShowUI, _
+                            _IsShowUI AndAlso Type.GetType("Mono.Runtime") Is Nothing, _
                             60000, _
                             _IsOverWrite, _
                             Microsoft.VisualBasic.FileIO.UICancelOption.DoNothing)

@@ -10,7 +10,7 @@ Partial Public Class F_test
             ' Nothing leaves the label showing its previous value.
             If str Is Nothing Then Return
 
-            If IsDate(str) Then
+            If IsDate(StrConv(str, vbNarrow)) Then
                 ' Full-width characters are narrowed to half-width before parsing; a parse failure
                 ' falls to the catch and shows the error text.
                 Dim dt As Date = Date.Parse(StrConv(str, vbNarrow))
