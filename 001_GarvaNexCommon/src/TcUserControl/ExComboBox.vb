@@ -1,5 +1,3 @@
-Imports System.ComponentModel
-
 Namespace TcUserControl
     ''' <summary>
     ''' A drop-down list whose items are ListData (display text and value). ItemList sets the
@@ -16,8 +14,7 @@ Namespace TcUserControl
             Public Property ItemValue As Object
         End Class
 
-        Private WithEvents cmbBox As New ComboBox With {.DropDownStyle = ComboBoxStyle.DropDownList, .Dock = DockStyle.Fill,
-                                                       .DisplayMember = "ItemDisplay", .ValueMember = "ItemValue"}
+        Private WithEvents cmbBox As New ComboBox With {.DropDownStyle = ComboBoxStyle.DropDownList, .Dock = DockStyle.Fill, .DisplayMember = "ItemDisplay"}
         Private _itemList As New ArrayList
 
         Public Event ExSelectionChangeCommitted(ByVal sender As Object, ByVal e As EventArgs)
@@ -41,7 +38,6 @@ Namespace TcUserControl
         End Property
 
         ''' <summary>The window handle of the combo box inside.</summary>
-        <Browsable(False)>
         Public ReadOnly Property BoxHandle As IntPtr
             Get
                 Return cmbBox.Handle
