@@ -180,7 +180,7 @@ Public Class C_EncDec
             frmb.EDMODE = mode
             frmb.SRCBYTE = srcBytes
             frmb.DERIVE_BYTES = New Rfc2898DeriveBytes(password, deriveKey, 1000)
-            frmb.BYTEKEY = Encoding.UTF8.GetBytes(DEFKEY)
+            frmb.BYTEKEY = Encoding.UTF8.GetBytes(password)
 
             frmb.StartPosition = FormStartPosition.CenterScreen
             frmb.lblMessage.Text = "暗号化中"

@@ -155,6 +155,6 @@ Public Class D_DecryptBinary
     End Sub
 
     Private Sub bgwThread_RunWorkerCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles bgwThread.RunWorkerCompleted
-        Me.OK_Button_Click(sender, e)
+        If Me.DialogResult = System.Windows.Forms.DialogResult.None Then Me.OK_Button_Click(sender, e)
     End Sub
 End Class

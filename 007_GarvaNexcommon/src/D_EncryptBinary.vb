@@ -126,6 +126,6 @@ Public Class D_EncryptBinary
     End Sub
 
     Private Sub bgwThread_RunWorkerCompleted(sender As Object, e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles bgwThread.RunWorkerCompleted
-        OK_Button_Click(sender, e)
+        If DialogResult = System.Windows.Forms.DialogResult.None Then OK_Button_Click(sender, e)
     End Sub
 End Class
