@@ -15,8 +15,8 @@ Public Class DL_Readme
 
     Private Sub DL_Readme_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         ' Runs on every close, including the title-bar close button, so the checkbox state is
-        ' always stored.
-        My.Settings.IsShowReadMe = Me.cbxIsNextRead.Checked
+        ' always stored; a decline stores True (Mono closes on the button's DialogResult before its Click).
+        My.Settings.IsShowReadMe = Me.cbxIsNextRead.Checked OrElse Me.DialogResult = Windows.Forms.DialogResult.Cancel
     End Sub
 
     Private Sub DL_Readme_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load

@@ -113,6 +113,7 @@ Partial Public Class Form1
      Handles Me.FormClosing
         ' Errors here are swallowed so the form still closes.
         Try
+            nfiKeitei.Visible = False   ' Mono: a tray icon left shown at exit crashes its finalizer
             If _PowerVisualForm IsNot Nothing Then
                 _PowerVisualForm.Close()
                 _PowerVisualForm.Dispose()
@@ -140,6 +141,7 @@ Partial Public Class Form1
             Dim pnt As Point
             ' If the splash check fails, the message loop ends before any setup or worker starts.
             If OpenSplash() = False Then
+                nfiKeitei.Visible = False   ' Mono: a tray icon left shown at exit hangs the process in its finalizer
                 Application.ExitThread()
                 Exit Sub
             End If
