@@ -1,0 +1,103 @@
+Imports System.Threading
+Imports System.Windows.Forms
+
+''' <summary>
+''' The program's surroundings for a form test: a temp folder with a copy of the shipped database
+''' (|DataDirectory|), readme.txt and TcLogManagerConfig.xml, made the current folder, and the user
+''' settings back at their defaults. Dispose puts the current folder back.
+''' </summary>
+Friend NotInheritable Class ProgramEnv
+    Implements IDisposable
+
+    Friend ReadOnly Folder As String = Path.Combine(Path.GetTempPath(), "scdpd-" & Guid.NewGuid().ToString("N"))
+    Private ReadOnly _oldFolder As String = Environment.CurrentDirectory
+
+    Friend Sub New()
+        Dim shipped As String = AppDomain.CurrentDomain.BaseDirectory   ' the build copies the program's files here
+        Directory.CreateDirectory(Path.Combine(Folder, "Data"))
+        For Each name As String In {Path.Combine("Data", "DB_KEIKAKUTEIDEN.sdf"), "readme.txt", "TcLogManagerConfig.xml"}
+            File.Copy(Path.Combine(shipped, name), Path.Combine(Folder, name))
+        Next
+        AppDomain.CurrentDomain.SetData("DataDirectory", Folder)
+        Environment.CurrentDirectory = Folder
+        Dim loaded As Boolean = scdpd.My.MySettings.Default.IsShowReadMe   ' Mono's Reset only resets settings loaded before
+        scdpd.My.MySettings.Default.Reset()
+    End Sub
+
+    ''' <summary>
+    ''' Runs work on a new UI thread (the program's workers report back to it) while a timer hands each
+    ''' modal dialog that opens to answer, which must close it. An assertion failing in either fails the test.
+    ''' </summary>
+    Friend Shared Sub Run(answer As Action(Of Form), work As Action)
+        Dim failure As Exception = Nothing
+        Dim body As ThreadStart =
+            Sub()
+                Using poster As New Control(), answering As New Windows.Forms.Timer With {.Interval = 100, .Enabled = True}
+                    poster.CreateControl()
+                    WindowsFormsSynchronizationContext.AutoInstall = False   ' keeps PostTo when a dialog's loop starts
+                    SynchronizationContext.SetSynchronizationContext(New PostTo(poster))
+                    AddHandler answering.Tick,
+                        Sub()
+                            For Each dialog As Form In Application.OpenForms.Cast(Of Form).Where(Function(f) f.Modal).ToList()
+                                Try
+                                    answer(dialog)
+                                Catch ex As Exception
+                                    failure = If(failure, ex)
+                                    dialog.Close()
+                                End Try
+                            Next
+                        End Sub
+                    Try
+                        work()
+                    Catch ex As Exception
+                        failure = If(failure, ex)
+                    End Try
+                End Using
+            End Sub
+        Dim ui As New Thread(body)
+        ui.SetApartmentState(ApartmentState.STA)
+        ui.Start()
+        ui.Join()
+        If failure IsNot Nothing Then Throw New Exception("on the UI thread", failure)
+    End Sub
+
+    ''' <summary>Posts the workers' reports to this UI thread (Mono's WinForms context posts to the process's first one).</summary>
+    Private NotInheritable Class PostTo
+        Inherits SynchronizationContext
+        Private ReadOnly _poster As Control
+
+        Friend Sub New(poster As Control)
+            _poster = poster
+        End Sub
+
+        Public Overrides Sub Post(d As SendOrPostCallback, state As Object)
+            _poster.BeginInvoke(d, state)
+        End Sub
+    End Class
+
+    ''' <summary>The program's start: its main window as My.MyApplication makes it (My.Forms.Form1), shown, so Form1_Load runs.</summary>
+    Friend Shared Function StartMain() As scdpd.Form1
+        Dim main As scdpd.Form1 = scdpd.My.MyProject.Forms.Form1
+        main.Show()
+        Return main
+    End Function
+
+    ''' <summary>An answer for Run: はい to the disclaimer, and every other dialog (the program's messages) closed.</summary>
+    Friend Shared Sub Accept(dialog As Form)
+        If TypeOf dialog Is scdpd.DL_Readme Then CType(dialog, scdpd.DL_Readme).OK_Button.PerformClick() Else dialog.Close()
+    End Sub
+
+    ''' <summary>Ends the program through the tray's 終了 after stopping its workers (cancelling bwtAudit stops the others).</summary>
+    Friend Shared Sub Quit(main As scdpd.Form1)
+        main.bwtAudit.CancelAsync()
+        Do While main.bwtAudit.IsBusy
+            Application.DoEvents()   ' the reports the workers have sent run here
+            Thread.Sleep(20)
+        Loop
+        main.tsmClose.PerformClick()
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Environment.CurrentDirectory = _oldFolder
+    End Sub
+End Class
