@@ -54,10 +54,10 @@ Friend NotInheritable Class ProgramEnv
                     End Try
                 End Using
             End Sub
-        Dim ui As New Thread(body)
+        Dim ui As New Thread(body) With {.IsBackground = True}
         ui.SetApartmentState(ApartmentState.STA)
         ui.Start()
-        ui.Join()
+        If Not ui.Join(TimeSpan.FromMinutes(2)) Then Throw New TimeoutException("the UI thread still runs (a dialog left open?)")
         If failure IsNot Nothing Then Throw New Exception("on the UI thread", failure)
     End Sub
 
