@@ -288,7 +288,6 @@ Partial Public Class Form1
             lblAlarm.Text = ""
             lbxList.Visible = False
             txtSrchWord.Text = ""
-            lblCorpName.Text = ""
 
 
             ' The target company ID is derived again from the saved prefecture and saved. This
