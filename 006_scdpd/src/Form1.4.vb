@@ -230,8 +230,8 @@ Partial Public Class Form1
 
                 ' Clearing DataSource here is what later lets a single hit hide the list. Searches
                 ' with more words keep the previous list.
+                lbxList.DataSource = Nothing   ' Mono: first, else the bound list selects its first entry again and searches it
                 lbxList.SelectedIndex = -1
-                lbxList.DataSource = Nothing
 
                 'さらに全角空白を"%"に置き換える 20101211
                 strWord(0) = strWord(0).Replace("　", "%")
