@@ -509,7 +509,7 @@ Partial Public Class Form1
 
             ' A message shorter than 5 characters is treated as no forecast. A self-closing notice
             ' is shown and no window opens.
-            If _pi.PowerInfo(CorpID).Message_J.Length < 5 Then
+            If Len(_pi.PowerInfo(CorpID).Message_J) < 5 Then
 
                 Dim f As New F_AutoCloseMessage
 
