@@ -241,8 +241,8 @@ Partial Public Class Form1
 
     Private Sub tsmPowerVisual_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tsmPowerVisual.Click
         Try
-            ' The field alone decides whether a click opens or closes the window.
-            If Me._PowerVisualForm IsNot Nothing Then
+            ' The field decides whether a click opens or closes the window; one closed by its own button is closed.
+            If Me._PowerVisualForm IsNot Nothing AndAlso Not Me._PowerVisualForm.IsDisposed Then
                 Me._PowerVisualForm.Close()
                 Me._PowerVisualForm.Dispose()
                 Me._PowerVisualForm = Nothing
