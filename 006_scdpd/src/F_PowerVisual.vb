@@ -156,6 +156,7 @@ Public Class F_PowerVisual
             If My.Settings.PowerVisualLocation_X = 0 Then
                 Me.StartPosition = FormStartPosition.CenterScreen
             Else
+                Me.StartPosition = FormStartPosition.Manual   ' Mono applies the start position after Load
                 Me.Location = New Point(My.Settings.PowerVisualLocation_X, My.Settings.PowerVisualLocation_Y)
             End If
 
