@@ -20,8 +20,10 @@ Friend NotInheritable Class ProgramEnv
         Next
         AppDomain.CurrentDomain.SetData("DataDirectory", Folder)
         Environment.CurrentDirectory = Folder
-        Dim loaded As Boolean = scdpd.My.MySettings.Default.IsShowReadMe   ' Mono's Reset only resets settings loaded before
-        scdpd.My.MySettings.Default.Reset()
+        ' Every setting back to its default (Mono's Reset keeps what an earlier run saved to user.config).
+        For Each setting As System.Configuration.SettingsProperty In scdpd.My.MySettings.Default.Properties
+            scdpd.My.MySettings.Default(setting.Name) = System.ComponentModel.TypeDescriptor.GetConverter(setting.PropertyType).ConvertFromInvariantString(CStr(setting.DefaultValue))
+        Next
     End Sub
 
     ''' <summary>
@@ -51,6 +53,8 @@ Friend NotInheritable Class ProgramEnv
                         work()
                     Catch ex As Exception
                         failure = If(failure, ex)
+                    Finally
+                        WindowsFormsSynchronizationContext.AutoInstall = True   ' for the tests that follow
                     End Try
                 End Using
             End Sub
