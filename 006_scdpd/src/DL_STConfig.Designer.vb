@@ -347,7 +347,7 @@ Partial Class DL_STConfig
         Me.lblVolVal.Name = "lblVolVal"
         Me.lblVolVal.Size = New System.Drawing.Size(24, 12)
         Me.lblVolVal.TabIndex = 104
-        Me.lblVolVal.Text = "50"
+        Me.lblVolVal.Text = "100"
         Me.lblVolVal.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
         '
         'lblRatVal
