@@ -271,6 +271,7 @@ Public Partial Class F_scheduler
 
     Private Sub btnUpd_Click(sender As System.Object, e As System.EventArgs) Handles btnUpd.Click
         Try
+            Me.BindingContext(dgvList.DataSource).EndCurrentEdit()   ' the row in edit: Mono's grid keeps it open when a button takes the focus
             ' AcceptChangesDuringUpdate marks the saved rows Unchanged, so FormClosing no longer
             ' asks.
             _dbc.DataAdapterCe.AcceptChangesDuringUpdate = True
@@ -480,7 +481,7 @@ Public Partial Class F_scheduler
             Else
                 If e.Button = Windows.Forms.MouseButtons.Left _
                    AndAlso IsDate(mcSchedule.SelectionStart) Then
-                    mcSchedule.BoldedDates = Nothing
+                    mcSchedule.RemoveAllBoldedDates()   ' Mono's BoldedDates = Nothing throws
                     mcSchedule.AddBoldedDate(mcSchedule.SelectionStart)
                 End If
             End If
@@ -1162,7 +1163,7 @@ Public Partial Class F_scheduler
     ''' can be edited.
     ''' </summary>
     Private Sub SetGridFormat()
-        Dim st As New DataGridViewCellStyle
+        Dim st As New DataGridViewCellStyle(dgvList.DefaultCellStyle)   ' font and colours: Mono does not fill them in as .NET does
         st.Alignment = DataGridViewContentAlignment.MiddleCenter
         st.BackColor = Color.LightYellow
         dgvList.DefaultCellStyle = st
