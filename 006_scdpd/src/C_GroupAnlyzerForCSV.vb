@@ -69,7 +69,8 @@ Public Class C_GroupAnlyzerForCSV
                 Try
                     ' The timeout is 60000 ms. If the target exists and isOverwrite is False, the
                     ' call throws, and InitRemoteFileInfo returns False.
-                    My.Computer.Network.DownloadFile(file, tempFilePath, uname, pwd, isshowUI, 60000, isOverwrite, FileIO.UICancelOption.DoNothing)
+                    ' Mono's progress dialog for it fails to build its controls: there it runs without one.
+                    My.Computer.Network.DownloadFile(file, tempFilePath, uname, pwd, isshowUI AndAlso Type.GetType("Mono.Runtime") Is Nothing, 60000, isOverwrite, FileIO.UICancelOption.DoNothing)
                 Catch ex As Exception
                     Throw ex
                 End Try

@@ -9,7 +9,7 @@ Public Class DL_Location
             Dim msgForm As F_AutoCloseMessage
             ' Only Added rows get IDs, counting up from the next free one. If that is 7, two new
             ' rows get 7 and 8.
-            Dim newId As String = _con.GetNewId("M_LOCATION", "ML_ID", GarvaNex.Common.TcDbClassLite.FILETYPE.SQLCE, GarvaNex.Common.TcDbClassLite.TRN_TYPE.NONE)
+            Dim newId As String = _con.GetNewId("M_LOCATION", "MR_ID", GarvaNex.Common.TcDbClassLite.FILETYPE.SQLCE, GarvaNex.Common.TcDbClassLite.TRN_TYPE.NONE)
             For Each r As DataRow In _ds.Tables(0).Rows
                 If (r.RowState = DataRowState.Added) Then
                     r.Item(0) = CInt(newId)

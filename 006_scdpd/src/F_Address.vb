@@ -170,6 +170,11 @@ Public Class F_Address
                                         "$" & CStr(_ds.Tables(0).Rows(0).Item("MK_CT")) & _
                                         ":" & CStr(_ds.Tables(0).Rows(0).Item("MK_CE")) & "]", 2, 0)
             End If
+            ' The date is written before the import starts: SQLite, unlike SQL CE, would make this write
+            ' wait for the import's transaction, which only ends on this thread.
+            If _IsAllUpdate = True Then
+                Call UpdateDateLocation(Me.txtFile.Text.Trim)
+            End If
             If dsDst IsNot Nothing AndAlso dsDst.Tables(0).Rows.Count > 0 Then
                 '件数セット
                 If IO.Path.GetExtension(Me.txtFile.Text.Trim) = ".csv" Then
@@ -211,11 +216,6 @@ Public Class F_Address
                     frm.lblMessage.Text = "取込データなし"
                     frm.ShowDialog(Me)
                 End If
-            End If
-            ' The date is written as soon as the worker has been started or the empty-data notice
-            ' has closed. It does not wait for the import to finish.
-            If _IsAllUpdate = True Then
-                Call UpdateDateLocation(Me.txtFile.Text.Trim)
             End If
         Catch ex As Exception
             Me.Cursor = Cursors.Default
@@ -642,10 +642,7 @@ Public Class F_Address
                         Exit Sub
                     End If
                     '空の場合、次の処理をskip
-                    If updDR(0) Is Nothing Then
-                        ' A database null arrives as DBNull, not Nothing, so it passes this test
-                        ' and reaches CType below. CType throws InvalidCastException, which the
-                        ' outer Catch turns into a cancel.
+                    If updDR(0) Is DBNull.Value Then
                         Continue For
                     ElseIf CType(updDR(0), String) = "" Then
                         Continue For
@@ -679,15 +676,15 @@ Public Class F_Address
                             Me._dbc2.UpdateDataAuto(updSQL, 1)
                         Else
                             ' Other CSV mapping: columns 0, 1 and 2 go to name, city and MA_COM,
-                            ' and column 3 to MA_STRT. Column 4 passes through Null2Int0 and
-                            ' narrowing, so MA_GRP always holds half-width digits.
+                            ' and column 3 to MA_STRT. Column 4 is narrowed before Null2Int0 (Mono's
+                            ' IsNumeric takes no full-width digits), so MA_GRP holds half-width digits.
                             updSQL = "INSERT INTO M_ADDRESS " & _
                                         "(MA_ID, MA_NAME, MA_CITY, MA_COM, MA_GRP, MA_SUBG, MA_STRT) " & _
                                         "VALUES (" & getID & ", '" & _
                                                      Replace(CType(updDR(0), String), "'", "''") & "', '" & _
                                                      Replace(CType(updDR(1), String), "'", "''") & "', '" & _
                                                      Replace(TcUtilClass.StringConvert.Null2Space(updDR(2)), "'", "''") & "', '" & _
-                                                     StrConv(TcUtilClass.ValueConvert.Null2Int0(updDR(4)).ToString(), VbStrConv.Narrow) & "', '', '" & _
+                                                     TcUtilClass.ValueConvert.Null2Int0(StrConv(TcUtilClass.StringConvert.Null2Space(updDR(4)), VbStrConv.Narrow)).ToString() & "', '', '" & _
                                                      Replace(TcUtilClass.StringConvert.Null2Space(updDR(3)), "'", "''") & "')"
                             Me._dbc2.UpdateDataAuto(updSQL, 1)
                         End If
@@ -728,7 +725,7 @@ Public Class F_Address
                         Exit Sub
                     End If
                     '空の場合、次の処理をskip
-                    If updDR(0) Is Nothing Then
+                    If updDR(0) Is DBNull.Value Then
                         Continue For
                     ElseIf CType(updDR(0), String) = "" Then
                         Continue For
