@@ -5,7 +5,7 @@ Public Class DL_Location
 
     Private Sub OK_Button_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OK_Button.Click
         Try
-            Me.BindingContext(dgvList.DataSource).EndCurrentEdit()   ' the row in edit: Mono's grid keeps it open when a button takes the focus
+            CType(dgvList.DataSource, DataTable).Rows.Cast(Of DataRow).ToList().ForEach(Sub(r) r.EndEdit())   ' Mono's grid leaves its row in edit when a button takes the focus
             Dim msgForm As F_AutoCloseMessage
             ' Only Added rows get IDs, counting up from the next free one. If that is 7, two new
             ' rows get 7 and 8.

@@ -271,7 +271,7 @@ Public Partial Class F_scheduler
 
     Private Sub btnUpd_Click(sender As System.Object, e As System.EventArgs) Handles btnUpd.Click
         Try
-            Me.BindingContext(dgvList.DataSource).EndCurrentEdit()   ' the row in edit: Mono's grid keeps it open when a button takes the focus
+            CType(dgvList.DataSource, DataTable).Rows.Cast(Of DataRow).ToList().ForEach(Sub(r) r.EndEdit())   ' Mono's grid leaves its row in edit when a button takes the focus
             ' AcceptChangesDuringUpdate marks the saved rows Unchanged, so FormClosing no longer
             ' asks.
             _dbc.DataAdapterCe.AcceptChangesDuringUpdate = True

@@ -73,7 +73,7 @@ Public Class F_scmaster
     Private Sub btnUpdate_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnUpdate.Click
 
         Try
-            Me.BindingContext(dgvList.DataSource).EndCurrentEdit()   ' the row in edit: Mono's grid keeps it open when a button takes the focus
+            CType(dgvList.DataSource, DataTable).Rows.Cast(Of DataRow).ToList().ForEach(Sub(r) r.EndEdit())   ' Mono's grid leaves its row in edit when a button takes the focus
             '新規データ向けのID更新
             Dim newid As String = _con.GetNewId("M_SCMASTER", "MS_ID", TcDbClassLite.FILETYPE.SQLCE, TcDbClassLite.TRN_TYPE.NEW_SC)
             Dim row As DataRow
