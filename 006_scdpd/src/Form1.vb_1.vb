@@ -232,10 +232,12 @@ Partial Public Class Form1
         ' RunWorkerAsync throws InvalidOperationException while the worker is busy. This loop
         ' polls every 100 ms until the earlier run has finished.
         While Me.bwtAudit.IsBusy
+            Application.DoEvents()   ' its end is reported on this thread: without this the loop never ends
             Thread.Sleep(100)
         End While
 
         Me.bwtAudit.RunWorkerAsync()
+        If Not bwtSilent1sec.IsBusy Then bwtSilent1sec.RunWorkerAsync()   ' it ends when it sees bwtAudit cancelled
 
     End Sub
 
