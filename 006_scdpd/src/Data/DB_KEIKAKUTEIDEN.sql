@@ -19,8 +19,8 @@ CREATE TABLE T_SCHEDULE (TS_ID int NOT NULL PRIMARY KEY, TS_SCDAY nchar(4), TS_S
   TS_GRP nvarchar(10), TS_SUBG nvarchar(10), TS_DISC bit, TS_KANKU nvarchar(10));
 -- Time slots of each company: start and end HHmm, company (NAMEONLY).
 CREATE TABLE M_SCMASTER (MS_ID int NOT NULL PRIMARY KEY, MS_START nchar(4), MS_END nchar(4), MS_KANKU nvarchar(10));
--- Group-file URLs: URL, date of the last file read, update flag. The key is MR_ID as F_Address reads it
--- (DL_Location asks for ML_ID).
+-- Group-file URLs: URL, date of the last file read, update flag. The key is MR_ID, as F_Address and DL_Location
+-- read it.
 CREATE TABLE M_LOCATION (MR_ID int NOT NULL PRIMARY KEY, MR_URL nvarchar(500), MR_DATE datetime, MR_UPDATE bit);
 -- Shutdown mails received.
 CREATE TABLE T_MAILLOG (TM_ID int NOT NULL PRIMARY KEY, TM_FROM nvarchar(500), TM_SUBJECT nvarchar(500),
@@ -75,3 +75,7 @@ INSERT INTO M_kentab VALUES
 (44,'岡山県','岡山県',NULL,NULL,NULL,'8中国'),
 (45,'広島県','広島県',NULL,NULL,NULL,'8中国'),
 (46,'山口県','山口県',NULL,NULL,NULL,'8中国');
+
+-- The group files 全更新 downloads. URL管理 edits a row's URL, date and update flag but adds no rows, so the
+-- file M_kentab names (the Kansai all-area list) has its row here: point its URL at the utility's file and tick it.
+INSERT INTO M_LOCATION VALUES (1,'http://127.0.0.1/all-area.xls','2011-03-11 00:00:00',0);
