@@ -44,8 +44,8 @@ Public Class DbManagementTests
     End Sub
 
     ' 環境マスタ, 時間割マスタ and URL管理 (the shipped all-area row): an edit still open in the grid's current
-    ' row (Mono's grid leaves it so when the button takes the focus) and new rows are saved, new rows
-    ' numbered from GetNewId.
+    ' row (Mono's grid leaves it so when the button takes the focus) and added rows are saved, new rows
+    ' numbered from GetNewId, the grid's untouched new row not.
     <Fact>
     Public Sub MasterEditorsSaveGridEditsAndNumberNewRows()
         Using env As New ProgramEnv()
