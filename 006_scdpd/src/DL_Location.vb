@@ -5,10 +5,12 @@ Public Class DL_Location
 
     Private Sub OK_Button_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OK_Button.Click
         Try
+            Dim edited As CurrencyManager = CType(BindingContext(dgvList.DataSource), CurrencyManager)   ' Mono's grid leaves its row in edit when a button takes the focus
+            If edited.Position >= 0 AndAlso CType(edited.Current, DataRowView).Row.ItemArray.Any(Function(v) v IsNot DBNull.Value) Then edited.EndCurrentEdit()
             Dim msgForm As F_AutoCloseMessage
             ' Only Added rows get IDs, counting up from the next free one. If that is 7, two new
             ' rows get 7 and 8.
-            Dim newId As String = _con.GetNewId("M_LOCATION", "ML_ID", GarvaNex.Common.TcDbClassLite.FILETYPE.SQLCE, GarvaNex.Common.TcDbClassLite.TRN_TYPE.NONE)
+            Dim newId As String = _con.GetNewId("M_LOCATION", "MR_ID", GarvaNex.Common.TcDbClassLite.FILETYPE.SQLCE, GarvaNex.Common.TcDbClassLite.TRN_TYPE.NONE)
             For Each r As DataRow In _ds.Tables(0).Rows
                 If (r.RowState = DataRowState.Added) Then
                     r.Item(0) = CInt(newId)
