@@ -28,7 +28,8 @@ Friend NotInheritable Class ProgramEnv
 
     ''' <summary>
     ''' Runs work on a new UI thread (the program's workers report back to it) while a timer hands each
-    ''' modal dialog that opens to answer, which must close it. An assertion failing in either fails the test.
+    ''' modal dialog that opens to answer, which must close it unless it closes by itself. An assertion failing
+    ''' in either fails the test. The thread's forms are closed when the work ends.
     ''' </summary>
     Friend Shared Sub Run(answer As Action(Of Form), work As Action)
         Dim failure As Exception = Nothing
@@ -40,7 +41,7 @@ Friend NotInheritable Class ProgramEnv
                     SynchronizationContext.SetSynchronizationContext(New PostTo(poster))
                     AddHandler answering.Tick,
                         Sub()
-                            For Each dialog As Form In Application.OpenForms.Cast(Of Form).Where(Function(f) f.Modal).ToList()
+                            For Each dialog As Form In OwnForms().Where(Function(f) f.Modal)
                                 Try
                                     answer(dialog)
                                 Catch ex As Exception
@@ -49,13 +50,14 @@ Friend NotInheritable Class ProgramEnv
                                 End Try
                             Next
                         End Sub
-                    Try
-                        work()
-                    Catch ex As Exception
-                        failure = If(failure, ex)
-                    Finally
-                        WindowsFormsSynchronizationContext.AutoInstall = True   ' for the tests that follow
-                    End Try
+                    For Each part As Action In {work, AddressOf CloseAll}
+                        Try
+                            part()
+                        Catch ex As Exception
+                            failure = If(failure, ex)
+                        End Try
+                    Next
+                    WindowsFormsSynchronizationContext.AutoInstall = True   ' for the tests that follow
                 End Using
             End Sub
         Dim ui As New Thread(body) With {.IsBackground = True}
@@ -63,6 +65,24 @@ Friend NotInheritable Class ProgramEnv
         ui.Start()
         If Not ui.Join(TimeSpan.FromMinutes(2)) Then Throw New TimeoutException("the UI thread still runs (a dialog left open?)")
         If failure IsNot Nothing Then Throw New Exception("on the UI thread", failure)
+    End Sub
+
+    ''' <summary>The forms made on this thread (Mono's Application.OpenForms holds every thread's).</summary>
+    Private Shared Function OwnForms() As List(Of Form)
+        Return Application.OpenForms.Cast(Of Form).Where(Function(f) Not f.InvokeRequired).ToList()
+    End Function
+
+    ''' <summary>
+    ''' Closes what the work left open, which would stay in Application.OpenForms for the tests that follow: a
+    ''' notice whose 2-second timer never ticks once the thread is gone, the main window (and its tray icon) of a
+    ''' test that failed before Quit, whose supervisor is stopped as Quit does.
+    ''' </summary>
+    Private Shared Sub CloseAll()
+        For Each f As Form In OwnForms()
+            Dim main As scdpd.Form1 = TryCast(f, scdpd.Form1)
+            If main IsNot Nothing AndAlso main.bwtAudit.IsBusy Then main.bwtAudit.CancelAsync()
+            f.Dispose()
+        Next
     End Sub
 
     ''' <summary>Posts the workers' reports to this UI thread (Mono's WinForms context posts to the process's first one).</summary>
