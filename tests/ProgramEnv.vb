@@ -39,15 +39,23 @@ Friend NotInheritable Class ProgramEnv
                     poster.CreateControl()
                     WindowsFormsSynchronizationContext.AutoInstall = False   ' keeps PostTo when a dialog's loop starts
                     SynchronizationContext.SetSynchronizationContext(New PostTo(poster))
+                    ' An answer runs from the message loop, not inside the tick: Mono fires no tick while one runs, so a
+                    ' dialog opened under an answer (the program's message, a worker's report) is answered too.
+                    Dim pending As New HashSet(Of Form)
                     AddHandler answering.Tick,
                         Sub()
-                            For Each dialog As Form In OwnForms().Where(Function(f) f.Modal)
-                                Try
-                                    answer(dialog)
-                                Catch ex As Exception
-                                    failure = If(failure, ex)
-                                    dialog.Close()
-                                End Try
+                            For Each dialog As Form In OwnForms()
+                                If dialog.Modal AndAlso pending.Add(dialog) Then poster.BeginInvoke(New Action(
+                                    Sub()
+                                        Try
+                                            If dialog.Modal AndAlso OwnForms().Contains(dialog) Then answer(dialog)
+                                        Catch ex As Exception
+                                            failure = If(failure, ex)
+                                            dialog.Close()
+                                        Finally
+                                            pending.Remove(dialog)
+                                        End Try
+                                    End Sub))
                             Next
                         End Sub
                     For Each part As Action In {work, AddressOf CloseAll}
