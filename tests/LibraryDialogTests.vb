@@ -65,37 +65,46 @@ Public Class LibraryDialogTests
         End Try
     End Sub
 
+    ' The progress dialogs close when their worker's report comes back: they run on a UI thread of their own.
     <Fact>
     Public Sub BinaryDialogsRoundTripAndReportAWrongKey()
         Dim src(300000) As Byte
         Dim r As New Random(7)
         r.NextBytes(src)
-        For Each mode As C_EncDec.EDMODE In {C_EncDec.EDMODE.AES, C_EncDec.EDMODE.DES, C_EncDec.EDMODE.TRPLDES, C_EncDec.EDMODE.DPAPI}
-            Dim enc As Byte() = C_EncDec.EncryptBinary(src, "鍵", mode)
-            Assert.NotEqual(src, enc)
-            Assert.Equal(src, C_EncDec.DecryptBinary(enc, "鍵", mode))
-        Next
-        Dim aes As Byte() = C_EncDec.EncryptBinary(src, "鍵")
-        Assert.Equal("復号化障害", Assert.ThrowsAny(Of Exception)(Function() C_EncDec.DecryptBinary(aes, "違う鍵")).Message)
+        ProgramEnv.Run(Sub(dialog)
+                       End Sub,
+            Sub()
+                For Each mode As C_EncDec.EDMODE In {C_EncDec.EDMODE.AES, C_EncDec.EDMODE.DES, C_EncDec.EDMODE.TRPLDES, C_EncDec.EDMODE.DPAPI}
+                    Dim enc As Byte() = C_EncDec.EncryptBinary(src, "鍵", mode)
+                    Assert.NotEqual(src, enc)
+                    Assert.Equal(src, C_EncDec.DecryptBinary(enc, "鍵", mode))
+                Next
+                Dim aes As Byte() = C_EncDec.EncryptBinary(src, "鍵")
+                Assert.Equal("復号化障害", Assert.ThrowsAny(Of Exception)(Function() C_EncDec.DecryptBinary(aes, "違う鍵")).Message)
+            End Sub)
     End Sub
 
     <Fact>
     Public Sub CancelStopsTheBinaryDialogs()
         Dim big(32 * 1024 * 1024) As Byte
-        Dim enc As Byte() = C_EncDec.EncryptBinary(big, "鍵")
         Dim cancel As EventHandler =
             Sub()
                 For Each f As Form In Application.OpenForms.Cast(Of Form).ToArray()
                     If f.Name.StartsWith("D_") AndAlso f.DialogResult = DialogResult.None Then Press(f, "Cancel_Button")
                 Next
             End Sub
-        AddHandler Application.Idle, cancel
-        Try
-            Assert.Equal("キャンセル", Assert.ThrowsAny(Of Exception)(Function() C_EncDec.EncryptBinary(big, "鍵")).Message)
-            Assert.Equal("キャンセル", Assert.ThrowsAny(Of Exception)(Function() C_EncDec.DecryptBinary(enc, "鍵")).Message)
-        Finally
-            RemoveHandler Application.Idle, cancel
-        End Try
+        ProgramEnv.Run(Sub(dialog)
+                       End Sub,
+            Sub()
+                Dim enc As Byte() = C_EncDec.EncryptBinary(big, "鍵")
+                AddHandler Application.Idle, cancel
+                Try
+                    Assert.Equal("キャンセル", Assert.ThrowsAny(Of Exception)(Function() C_EncDec.EncryptBinary(big, "鍵")).Message)
+                    Assert.Equal("キャンセル", Assert.ThrowsAny(Of Exception)(Function() C_EncDec.DecryptBinary(enc, "鍵")).Message)
+                Finally
+                    RemoveHandler Application.Idle, cancel
+                End Try
+            End Sub)
     End Sub
 
     <Fact>

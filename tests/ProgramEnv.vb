@@ -1,5 +1,40 @@
+Imports System.Reflection
 Imports System.Threading
 Imports System.Windows.Forms
+
+<Assembly: WinFormsHome>
+
+''' <summary>
+''' Mono's WinForms ties two things of the whole process to the first thread that makes a control: every post of
+''' WindowsFormsSynchronizationContext goes to that thread, and Application.ExitThread outside a message loop (the
+''' program's start when the disclaimer is declined) sends its quit there, ending that thread's next modal loop.
+''' Before the first test that thread is made here and parked, so neither lands on a test's thread, whichever test
+''' comes first: UI whose workers report back runs on its own thread through ProgramEnv.Run.
+''' </summary>
+<AttributeUsage(AttributeTargets.Assembly)>
+Friend NotInheritable Class WinFormsHomeAttribute
+    Inherits Xunit.Sdk.BeforeAfterTestAttribute
+
+    Private Shared ReadOnly Home As New Lazy(Of Thread)(
+        Function()
+            Dim made As New ManualResetEventSlim()
+            Dim parked As New Thread(
+                Sub()
+                    Using New Control()
+                    End Using
+                    made.Set()
+                    Thread.Sleep(Timeout.Infinite)
+                End Sub) With {.IsBackground = True}
+            parked.SetApartmentState(ApartmentState.STA)
+            parked.Start()
+            made.Wait()
+            Return parked
+        End Function)
+
+    Public Overrides Sub Before(methodUnderTest As MethodInfo)
+        Dim unused As Thread = Home.Value
+    End Sub
+End Class
 
 ''' <summary>
 ''' The program's surroundings for a form test: a temp folder with a copy of the shipped database
