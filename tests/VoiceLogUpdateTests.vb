@@ -71,7 +71,16 @@ Public Class VoiceLogUpdateTests
             scdpd.M_Comon.ComSubVoice("内蔵の声")
             Dim tool As Object = GetType(scdpd.M_Comon).GetField("_vc", BindingFlags.NonPublic Or BindingFlags.Static).GetValue(Nothing)
             Dim player = CType(GetType(GarvaNex.Common.C_VoiceMessage).GetField("_spl", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(tool), Media.SoundPlayer)
-            Assert.Equal("RIFF", Encoding.ASCII.GetString(CType(player.Stream, MemoryStream).ToArray(), 0, 4))
+            Dim wave As Byte() = CType(player.Stream, MemoryStream).ToArray()
+            ' Without a sound device Mono plays through a stand-in device that takes no frames: the playback never
+            ' ends and keeps a core busy for the tests that follow. Once it plays, it is stopped as the program does.
+            Dim playing As FieldInfo = GetType(Media.SoundPlayer).GetField("adata", BindingFlags.NonPublic Or BindingFlags.Instance)
+            Dim limit As Date = Now.AddSeconds(10)
+            Do While playing.GetValue(player) Is Nothing AndAlso Now < limit
+                Thread.Sleep(10)
+            Loop
+            scdpd.M_Comon.ComSubVoiceStop()
+            Assert.Equal("RIFF", Encoding.ASCII.GetString(wave, 0, 4))
         End Using
     End Sub
 
