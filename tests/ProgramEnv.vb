@@ -20,8 +20,11 @@ Friend NotInheritable Class WinFormsHomeAttribute
             Dim made As New ManualResetEventSlim()
             Dim parked As New Thread(
                 Sub()
-                    Using New Control()
-                    End Using
+                    Try
+                        Using New Control()
+                        End Using
+                    Catch ex As Exception   ' no display: the tests that need one fail by themselves, the others run
+                    End Try
                     made.Set()
                     Thread.Sleep(Timeout.Infinite)
                 End Sub) With {.IsBackground = True}
