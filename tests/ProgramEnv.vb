@@ -2,23 +2,28 @@ Imports System.Reflection
 Imports System.Threading
 Imports System.Windows.Forms
 
-<Assembly: WinFormsHome>
+<Assembly: TestProcess>
 
 ''' <summary>
-''' Mono's WinForms ties two things of the whole process to the first thread that makes a control: every post of
+''' What the whole test process shares, set before its first test, whichever test comes first.
+''' Saved settings: Mono keeps them in one user.config under ~/.local/share for every test run of the machine, so a
+''' run read what earlier runs saved, and runs at the same time read each other's half-written file (Save and Reload
+''' threw, and the program's handlers stopped half-way): each test process gets a folder of its own.
+''' WinForms: Mono ties two things to the first thread that makes a control: every post of
 ''' WindowsFormsSynchronizationContext goes to that thread, and Application.ExitThread outside a message loop (the
-''' program's start when the disclaimer is declined) sends its quit there, ending that thread's next modal loop.
-''' Before the first test that thread is made here and parked, so neither lands on a test's thread, whichever test
-''' comes first: UI whose workers report back runs on its own thread through ProgramEnv.Run.
+''' program's start when the disclaimer is declined) sends its quit there, ending that thread's next modal loop. That
+''' thread is made here and parked, so neither lands on a test's thread: UI whose workers report back runs on its own
+''' thread through ProgramEnv.Run.
 ''' </summary>
 <AttributeUsage(AttributeTargets.Assembly)>
-Friend NotInheritable Class WinFormsHomeAttribute
+Friend NotInheritable Class TestProcessAttribute
     Inherits Xunit.Sdk.BeforeAfterTestAttribute
 
-    Private Shared ReadOnly Home As New Lazy(Of Thread)(
+    Private Shared ReadOnly Prepared As New Lazy(Of Boolean)(
         Function()
+            Environment.SetEnvironmentVariable("XDG_DATA_HOME", Path.Combine(Path.GetTempPath(), "scdpd-" & Guid.NewGuid().ToString("N")))
             Dim made As New ManualResetEventSlim()
-            Dim parked As New Thread(
+            Dim home As New Thread(
                 Sub()
                     Try
                         Using New Control()
@@ -28,14 +33,14 @@ Friend NotInheritable Class WinFormsHomeAttribute
                     made.Set()
                     Thread.Sleep(Timeout.Infinite)
                 End Sub) With {.IsBackground = True}
-            parked.SetApartmentState(ApartmentState.STA)
-            parked.Start()
+            home.SetApartmentState(ApartmentState.STA)
+            home.Start()
             made.Wait()
-            Return parked
+            Return True
         End Function)
 
     Public Overrides Sub Before(methodUnderTest As MethodInfo)
-        Dim unused As Thread = Home.Value
+        Dim unused As Boolean = Prepared.Value
     End Sub
 End Class
 
@@ -58,7 +63,7 @@ Friend NotInheritable Class ProgramEnv
         Next
         AppDomain.CurrentDomain.SetData("DataDirectory", Folder)
         Environment.CurrentDirectory = Folder
-        ' Every setting back to its default (Mono's Reset keeps what an earlier run saved to user.config).
+        ' Every setting back to its default (Mono's Reset keeps what an earlier test saved to user.config).
         For Each setting As System.Configuration.SettingsProperty In scdpd.My.MySettings.Default.Properties
             scdpd.My.MySettings.Default(setting.Name) = System.ComponentModel.TypeDescriptor.GetConverter(setting.PropertyType).ConvertFromInvariantString(CStr(setting.DefaultValue))
         Next
