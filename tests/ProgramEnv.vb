@@ -1,5 +1,48 @@
+Imports System.Reflection
 Imports System.Threading
 Imports System.Windows.Forms
+
+<Assembly: TestProcess>
+
+''' <summary>
+''' What the whole test process shares, set before its first test, whichever test comes first.
+''' Saved settings: Mono keeps them in one user.config under ~/.local/share for every test run of the machine, so a
+''' run read what earlier runs saved, and runs at the same time read each other's half-written file (Save and Reload
+''' threw, and the program's handlers stopped half-way): each test process gets a folder of its own.
+''' WinForms: Mono ties two things to the first thread that makes a control: every post of
+''' WindowsFormsSynchronizationContext goes to that thread, and Application.ExitThread outside a message loop (the
+''' program's start when the disclaimer is declined) sends its quit there, ending that thread's next modal loop. That
+''' thread is made here and parked, so neither lands on a test's thread: UI whose workers report back runs on its own
+''' thread through ProgramEnv.Run.
+''' </summary>
+<AttributeUsage(AttributeTargets.Assembly)>
+Friend NotInheritable Class TestProcessAttribute
+    Inherits Xunit.Sdk.BeforeAfterTestAttribute
+
+    Private Shared ReadOnly Prepared As New Lazy(Of Boolean)(
+        Function()
+            Environment.SetEnvironmentVariable("XDG_DATA_HOME", Path.Combine(Path.GetTempPath(), "scdpd-" & Guid.NewGuid().ToString("N")))
+            Dim made As New ManualResetEventSlim()
+            Dim home As New Thread(
+                Sub()
+                    Try
+                        Using New Control()
+                        End Using
+                    Catch ex As Exception   ' no display: the tests that need one fail by themselves, the others run
+                    End Try
+                    made.Set()
+                    Thread.Sleep(Timeout.Infinite)
+                End Sub) With {.IsBackground = True}
+            home.SetApartmentState(ApartmentState.STA)
+            home.Start()
+            made.Wait()
+            Return True
+        End Function)
+
+    Public Overrides Sub Before(methodUnderTest As MethodInfo)
+        Dim unused As Boolean = Prepared.Value
+    End Sub
+End Class
 
 ''' <summary>
 ''' The program's surroundings for a form test: a temp folder with a copy of the shipped database
@@ -20,7 +63,7 @@ Friend NotInheritable Class ProgramEnv
         Next
         AppDomain.CurrentDomain.SetData("DataDirectory", Folder)
         Environment.CurrentDirectory = Folder
-        ' Every setting back to its default (Mono's Reset keeps what an earlier run saved to user.config).
+        ' Every setting back to its default (Mono's Reset keeps what an earlier test saved to user.config).
         For Each setting As System.Configuration.SettingsProperty In scdpd.My.MySettings.Default.Properties
             scdpd.My.MySettings.Default(setting.Name) = System.ComponentModel.TypeDescriptor.GetConverter(setting.PropertyType).ConvertFromInvariantString(CStr(setting.DefaultValue))
         Next
@@ -28,7 +71,8 @@ Friend NotInheritable Class ProgramEnv
 
     ''' <summary>
     ''' Runs work on a new UI thread (the program's workers report back to it) while a timer hands each
-    ''' modal dialog that opens to answer, which must close it. An assertion failing in either fails the test.
+    ''' modal dialog that opens to answer, which must close it unless it closes by itself. An assertion failing
+    ''' in either fails the test. The thread's forms are closed when the work ends.
     ''' </summary>
     Friend Shared Sub Run(answer As Action(Of Form), work As Action)
         Dim failure As Exception = Nothing
@@ -38,24 +82,33 @@ Friend NotInheritable Class ProgramEnv
                     poster.CreateControl()
                     WindowsFormsSynchronizationContext.AutoInstall = False   ' keeps PostTo when a dialog's loop starts
                     SynchronizationContext.SetSynchronizationContext(New PostTo(poster))
+                    ' An answer runs from the message loop, not inside the tick: Mono fires no tick while one runs, so a
+                    ' dialog opened under an answer (the program's message, a worker's report) is answered too.
+                    Dim pending As New HashSet(Of Form)
                     AddHandler answering.Tick,
                         Sub()
-                            For Each dialog As Form In Application.OpenForms.Cast(Of Form).Where(Function(f) f.Modal).ToList()
-                                Try
-                                    answer(dialog)
-                                Catch ex As Exception
-                                    failure = If(failure, ex)
-                                    dialog.Close()
-                                End Try
+                            For Each dialog As Form In OwnForms()
+                                If dialog.Modal AndAlso pending.Add(dialog) Then poster.BeginInvoke(New Action(
+                                    Sub()
+                                        Try
+                                            If dialog.Modal AndAlso OwnForms().Contains(dialog) Then answer(dialog)
+                                        Catch ex As Exception
+                                            failure = If(failure, ex)
+                                            dialog.Close()
+                                        Finally
+                                            pending.Remove(dialog)
+                                        End Try
+                                    End Sub))
                             Next
                         End Sub
-                    Try
-                        work()
-                    Catch ex As Exception
-                        failure = If(failure, ex)
-                    Finally
-                        WindowsFormsSynchronizationContext.AutoInstall = True   ' for the tests that follow
-                    End Try
+                    For Each part As Action In {work, AddressOf CloseAll}
+                        Try
+                            part()
+                        Catch ex As Exception
+                            failure = If(failure, ex)
+                        End Try
+                    Next
+                    WindowsFormsSynchronizationContext.AutoInstall = True   ' for the tests that follow
                 End Using
             End Sub
         Dim ui As New Thread(body) With {.IsBackground = True}
@@ -63,6 +116,24 @@ Friend NotInheritable Class ProgramEnv
         ui.Start()
         If Not ui.Join(TimeSpan.FromMinutes(2)) Then Throw New TimeoutException("the UI thread still runs (a dialog left open?)")
         If failure IsNot Nothing Then Throw New Exception("on the UI thread", failure)
+    End Sub
+
+    ''' <summary>The forms made on this thread (Mono's Application.OpenForms holds every thread's).</summary>
+    Private Shared Function OwnForms() As List(Of Form)
+        Return Application.OpenForms.Cast(Of Form).Where(Function(f) Not f.InvokeRequired).ToList()
+    End Function
+
+    ''' <summary>
+    ''' Closes what the work left open, which would stay in Application.OpenForms for the tests that follow: a
+    ''' notice whose 2-second timer never ticks once the thread is gone, the main window (and its tray icon) of a
+    ''' test that failed before Quit, whose supervisor is stopped as Quit does.
+    ''' </summary>
+    Private Shared Sub CloseAll()
+        For Each f As Form In OwnForms()
+            Dim main As scdpd.Form1 = TryCast(f, scdpd.Form1)
+            If main IsNot Nothing AndAlso main.bwtAudit.IsBusy Then main.bwtAudit.CancelAsync()
+            f.Dispose()
+        Next
     End Sub
 
     ''' <summary>Posts the workers' reports to this UI thread (Mono's WinForms context posts to the process's first one).</summary>
