@@ -113,17 +113,17 @@ Partial Public Class Form1
 
                 If Not tmrPowerOff.Enabled And _dfm Is Nothing And _dlpd Is Nothing Then
                     actionMode = E_ACTIONMODE.SCHDULECOUNTDOWN
-                    bwtAudit.ReportProgress(10)
+                    bwtAudit.ReportProgress(10, actionMode)
                 End If
 
                 If Not bwtMail.IsBusy AndAlso My.Settings.IsRemoteControl Then
                     actionMode = E_ACTIONMODE.MAILTHREAD_START
-                    bwtAudit.ReportProgress(10)
+                    bwtAudit.ReportProgress(10, actionMode)
                 End If
 
                 actionMode = E_ACTIONMODE.POWERPLAN_CHANGE
 
-                bwtAudit.ReportProgress(10)
+                bwtAudit.ReportProgress(10, actionMode)
             End While
 
             tmrPeekTime.Stop()
@@ -141,7 +141,7 @@ Partial Public Class Form1
     Private Sub bwtAudit_ProgressChanged(ByVal sender As System.Object, ByVal e As System.ComponentModel.ProgressChangedEventArgs) Handles bwtAudit.ProgressChanged
 
         Try
-            Select Case actionMode
+            Select Case CType(If(e.UserState, actionMode), E_ACTIONMODE)   ' the mode sent with the report (actionMode is overwritten at once)
                 Case E_ACTIONMODE.MAILTHREAD_START
                     StartMailCheck() ' Mailスレッドスタート
                 Case E_ACTIONMODE.SCHDULECOUNTDOWN
