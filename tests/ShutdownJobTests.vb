@@ -1,0 +1,149 @@
+Imports System.Reflection
+Imports System.Text
+Imports System.Threading
+Imports System.Windows.Forms
+Imports Mono.Data.Sqlite
+Imports scdpd.C_PowerInfo
+
+''' <summary>
+''' The shutdown jobs through the program. Each ends in Form1's Shutdown: on battery it starts shutdown.exe -s -f (the
+''' stand-in stubs/shutdown.exe, first on PATH here, adds the call to shutdown.log in the current folder), on mains it
+''' suspends (Mono does nothing there) after logging the state in scdpd.log. Mains and battery come from a power-supply
+''' folder of the test (SCDPD_POWER_SUPPLY, see stubs/PowerStatus.vb).
+''' </summary>
+Public Class ShutdownJobTests
+    Private Shared ReadOnly Sjis As Encoding = Encoding.GetEncoding("shift_jis")
+
+    Shared Sub New()
+        Dim stubs As String = Path.GetFullPath(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", "..", "stubs"))
+        Environment.SetEnvironmentVariable("PATH", stubs & Path.PathSeparator & Environment.GetEnvironmentVariable("PATH"))
+    End Sub
+
+    ''' <summary>The machine's supplies while the test runs: mains plugged in or not, and a battery with its charge (20 Wh used at 10 W).</summary>
+    Private NotInheritable Class Supplies
+        Implements IDisposable
+
+        Friend Sub New(env As ProgramEnv, online As Boolean, capacity As Integer)
+            Dim root As String = Path.Combine(env.Folder, "power_supply")
+            Dim write = Sub(supply As String, name As String, value As String)
+                            Directory.CreateDirectory(Path.Combine(root, supply))
+                            File.WriteAllText(Path.Combine(root, supply, name), value & vbLf)
+                        End Sub
+            write("AC", "type", "Mains") : write("AC", "online", If(online, "1", "0"))
+            write("BAT0", "type", "Battery") : write("BAT0", "capacity", CStr(capacity))
+            write("BAT0", "energy_now", "20000000") : write("BAT0", "power_now", "10000000")
+            Environment.SetEnvironmentVariable("SCDPD_POWER_SUPPLY", root)
+        End Sub
+
+        Public Sub Dispose() Implements IDisposable.Dispose
+            Environment.SetEnvironmentVariable("SCDPD_POWER_SUPPLY", Nothing)
+        End Sub
+    End Class
+
+    ''' <summary>The user's saved area 東京都 千代田区 丸の内 一丁目 (group 1-A) with AP on, and that group's outage today from start to 23:59.</summary>
+    Private Shared Sub PlanOutage(env As ProgramEnv, start As Date)
+        Using con As New SqliteConnection("Data Source=" & Path.Combine(env.Folder, "Data", "DB_KEIKAKUTEIDEN.sdf")),
+              cmd As New SqliteCommand("INSERT INTO M_ADDRESS VALUES (1, '東京都', '千代田区', '丸の内', '1', 'A', '一丁目');" &
+                                       "INSERT INTO T_SCHEDULE VALUES (1, @day, @start, '2359', '1', 'A', 0, '東京')", con)
+            con.Open()
+            cmd.Parameters.AddWithValue("@day", start.ToString("MMdd"))
+            cmd.Parameters.AddWithValue("@start", start.ToString("HHmm"))
+            cmd.ExecuteNonQuery()
+        End Using
+        With scdpd.My.MySettings.Default
+            .my都県 = "東京都" : .my市区郡 = "千代田区" : .my大字通称 = "丸の内" : .my字丁目 = "一丁目"
+            .myグループ = "1" : .myサブグループ = "A" : .自動電源OFF = True
+        End With
+    End Sub
+
+    ''' <summary>Lets the program run (its workers report, its timers tick) until done holds.</summary>
+    Private Shared Sub WaitFor(done As Func(Of Boolean))
+        Dim limit As Date = Now.AddSeconds(20)
+        Do Until done()
+            Assert.True(Now < limit, "still waiting after 20 s")
+            Application.DoEvents()
+            Thread.Sleep(20)
+        Loop
+    End Sub
+
+    ''' <summary>The calls the shutdown stand-in recorded.</summary>
+    Private Shared Function ShutdownCalls(env As ProgramEnv) As String()
+        Dim file As String = Path.Combine(env.Folder, "shutdown.log")
+        Return If(IO.File.Exists(file), IO.File.ReadAllLines(file), New String() {})
+    End Function
+
+    Private Shared Function LogLines(env As ProgramEnv) As String()
+        Dim file As String = Path.Combine(env.Folder, "scdpd.log")
+        Return If(IO.File.Exists(file), IO.File.ReadAllLines(file, Sjis), New String() {})
+    End Function
+
+    ' AP: for the group's outage 12 minutes ahead the status bar counts down to ten minutes before it and warns at
+    ' each of the last minutes; at zero DL_CancelWait counts down from 60 and then shuts down: on battery
+    ' shutdown.exe -s -f, the cause logged.
+    <Fact>
+    Public Sub AutoPowerOffCountsDownWarnsThenShutsDown()
+        Using env As New ProgramEnv(), power As New Supplies(env, False, 80)
+            PlanOutage(env, Now.AddMinutes(12))
+            scdpd.My.MySettings.Default.ログを収集する = True
+            Dim countdown As FieldInfo = GetType(scdpd.Form1).GetField("ctsec", BindingFlags.Instance Or BindingFlags.NonPublic)
+            Dim waited As String = Nothing
+            ProgramEnv.Run(
+                Sub(dialog)
+                    Dim wait As scdpd.DL_CancelWait = TryCast(dialog, scdpd.DL_CancelWait)
+                    If wait Is Nothing Then
+                        ProgramEnv.Accept(dialog)
+                    ElseIf waited Is Nothing Then
+                        waited = wait.Text & " " & wait.lblCount.Text
+                        wait.lblCount.Text = "02"   ' its own count, two seconds before the timeout
+                    End If
+                End Sub,
+                Sub()
+                    Dim main As scdpd.Form1 = ProgramEnv.StartMain()
+                    WaitFor(Function() main.tspLblCountDown.Visible)
+                    Assert.Matches("^00時間0[12]分\d\d秒$", main.tspLblCountDown.Text)
+                    Assert.StartsWith("自動シャットダウンまで", main.tspLblMessage.Text)
+                    countdown.SetValue(main, 61L)
+                    WaitFor(Function() main.lblAlarm.Text = "あと1分で電源オフです")
+                    countdown.SetValue(main, 1L)
+                    WaitFor(Function() ShutdownCalls(env).Length > 0)
+                    ProgramEnv.Quit(main)
+                End Sub)
+            Assert.Equal("待ち処理の実行判断(オーバータイム) 60", waited)
+            Assert.Matches("^\d{4}/\d\d/\d\d \d\d:\d\d:\d\d -s -f$", ShutdownCalls(env).Single())
+            Dim log As String() = LogLines(env)
+            Assert.Contains(log, Function(line) line.EndsWith("計画停電シャットダウン(0)"))
+            Assert.EndsWith("シャットダウン。ログアウトモード　開始", log.Last())
+        End Using
+    End Sub
+
+    ' DL_CancelWait cancelled (here for a low battery with PS on) does nothing: no shutdown, nothing logged, and the
+    ' AP countdown that the request stopped goes on.
+    <Fact>
+    Public Sub ACancelledShutdownDoesNothingAndTheCountdownGoesOn()
+        Using env As New ProgramEnv(), power As New Supplies(env, False, 20)
+            PlanOutage(env, Now.AddMinutes(30))
+            scdpd.My.MySettings.Default.電源で動作中でもバッテリチェックする = True
+            Dim cancelled As Boolean = False
+            ProgramEnv.Run(
+                Sub(dialog)
+                    If TypeOf dialog Is scdpd.DL_CancelWait Then
+                        CType(dialog, scdpd.DL_CancelWait).Cancel_Button.PerformClick()
+                        cancelled = True
+                    Else
+                        ProgramEnv.Accept(dialog)
+                    End If
+                End Sub,
+                Sub()
+                    Dim main As scdpd.Form1 = ProgramEnv.StartMain()
+                    WaitFor(Function() cancelled AndAlso main.lblAlarm.Text = "バッテリー残量閾値越え")
+                    WaitFor(Function() main.tmrPowerOff.Enabled)
+                    Dim shown As String = main.tspLblCountDown.Text
+                    WaitFor(Function() main.tspLblCountDown.Text <> shown)
+                    Assert.Matches("^00時間19分\d\d秒$", main.tspLblCountDown.Text)
+                    ProgramEnv.Quit(main)
+                End Sub)
+            Assert.Empty(ShutdownCalls(env))
+            Assert.DoesNotContain(LogLines(env), Function(line) line.Contains("シャットダウン。"))
+        End Using
+    End Sub
+End Class
