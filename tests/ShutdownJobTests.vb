@@ -4,6 +4,7 @@ Imports System.Threading
 Imports System.Windows.Forms
 Imports Mono.Data.Sqlite
 Imports scdpd.C_PowerInfo
+Imports GarvaNex.Common.TcUserControl
 
 ''' <summary>
 ''' The shutdown jobs through the program. Each ends in Form1's Shutdown: on battery it starts shutdown.exe -s -f (the
@@ -66,6 +67,13 @@ Public Class ShutdownJobTests
         Loop
     End Sub
 
+    ''' <summary>The program's start, once its first 5-minute check (リセット, SetTimer, PowerSync) has run.</summary>
+    Private Shared Function StartSettled() As scdpd.Form1
+        Dim main As scdpd.Form1 = ProgramEnv.StartMain()
+        WaitFor(Function() main.lblPowerLimit.Text <> "")
+        Return main
+    End Function
+
     ''' <summary>The calls the shutdown stand-in recorded.</summary>
     Private Shared Function ShutdownCalls(env As ProgramEnv) As String()
         Dim file As String = Path.Combine(env.Folder, "shutdown.log")
@@ -76,6 +84,13 @@ Public Class ShutdownJobTests
         Dim file As String = Path.Combine(env.Folder, "scdpd.log")
         Return If(IO.File.Exists(file), IO.File.ReadAllLines(file, Sjis), New String() {})
     End Function
+
+    ''' <summary>The item of the settings menu (環境設定) with that value, chosen as a user does.</summary>
+    Private Shared Sub OpenSetting(main As scdpd.Form1, value As Integer)
+        Dim box As ComboBox = CType(main.ecmbSysConSelect.Controls(0), ComboBox)
+        box.SelectedIndex = main.ecmbSysConSelect.ItemList.Cast(Of ExComboBox.ListData).ToList().FindIndex(Function(li) CInt(li.ItemValue) = value)
+        GetType(ComboBox).GetMethod("OnSelectionChangeCommitted", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(box, {EventArgs.Empty})
+    End Sub
 
     ' AP: for the group's outage 12 minutes ahead the status bar counts down to ten minutes before it and warns at
     ' each of the last minutes; at zero DL_CancelWait counts down from 60 and then shuts down: on battery
@@ -144,6 +159,152 @@ Public Class ShutdownJobTests
                 End Sub)
             Assert.Empty(ShutdownCalls(env))
             Assert.DoesNotContain(LogLines(env), Function(line) line.Contains("シャットダウン。"))
+        End Using
+    End Sub
+
+    ' Within ten minutes of the outage DL_PowerDown asks at once: 解除 turns AP off; 電源オフ shuts down without
+    ' DL_CancelWait, and on mains an outage always hibernates, whatever SH says.
+    <Fact>
+    Public Sub WithinTenMinutesDL_PowerDownTurnsAPOffOrShutsDownAtOnce()
+        Using env As New ProgramEnv(), power As New Supplies(env, True, 100)
+            PlanOutage(env, Now.AddMinutes(5))
+            scdpd.My.MySettings.Default.シャットダウンをスタンバイモードにする = True
+            Dim button As String = "Cancel_Button", asked As String = Nothing
+            ProgramEnv.Run(
+                Sub(dialog)
+                    Dim down As scdpd.DL_PowerDown = TryCast(dialog, scdpd.DL_PowerDown)
+                    If down Is Nothing Then Assert.IsNotType(Of scdpd.DL_CancelWait)(dialog) : ProgramEnv.Accept(dialog) : Return
+                    asked = down.lblBoad.Text
+                    CType(down.Controls.Find(button, True).Single(), Button).PerformClick()
+                End Sub,
+                Sub()
+                    Dim main As scdpd.Form1 = ProgramEnv.StartMain()
+                    WaitFor(Function() asked IsNot Nothing AndAlso Not main.cbxAutoPowerOff.Checked)
+                    Assert.StartsWith("まもなく計画停電時間になります。", asked)
+                    Assert.False(main.tmrPowerOff.Enabled)
+                    ProgramEnv.Quit(main)
+
+                    button = "OK_Button"
+                    main = ProgramEnv.StartMain()
+                    WaitFor(Function() LogLines(env).Length > 0)
+                    ProgramEnv.Quit(main)
+                End Sub)
+            Assert.EndsWith("シャットダウン。休止モードまたは、スタンバイモード　開始", LogLines(env).Last())
+            Assert.Empty(ShutdownCalls(env))
+        End Using
+    End Sub
+
+    ' SH: the switch flips standby and hibernation (setting, tooltip, notice); a shutdown for another cause than an
+    ' outage, here PL switched on by its button and a company at 99%, then suspends on mains in that state.
+    <Fact>
+    Public Sub StandbyOrHibernateChoosesTheSuspendState()
+        Using env As New ProgramEnv(), power As New Supplies(env, True, 100), server As New PowerCsvServer()
+            server.PointAt()
+            server.Serve(PowerCorpID.KANSAI, PowerCsvServer.Csv(PowerCorpID.KANSAI, 2500, 2475))
+            Dim notices As New List(Of String)
+            ProgramEnv.Run(
+                Sub(dialog)
+                    If TypeOf dialog Is scdpd.F_AutoCloseMessage Then notices.Add(CType(dialog, scdpd.F_AutoCloseMessage).lblMessage.Text)
+                    If TypeOf dialog Is scdpd.DL_CancelWait Then CType(dialog, scdpd.DL_CancelWait).OK_Button.PerformClick() Else ProgramEnv.Accept(dialog)
+                End Sub,
+                Sub()
+                    Dim main As scdpd.Form1 = StartSettled()
+                    main.btnHyberOrStandbySW.PerformClick()
+                    Assert.True(scdpd.My.MySettings.Default.シャットダウンをスタンバイモードにする)
+                    Assert.EndsWith("スタンバイ　ON", main.ttpMain.GetToolTip(main.btnHyberOrStandbySW))
+                    main.btnPowerLinkSW.PerformClick()
+                    main.tsmCCKanden.PerformClick()
+                    WaitFor(Function() LogLines(env).Length > 0)
+                    main.btnHyberOrStandbySW.PerformClick()
+                    Assert.False(scdpd.My.MySettings.Default.シャットダウンをスタンバイモードにする)
+                    Assert.EndsWith("休止　ON", main.ttpMain.GetToolTip(main.btnHyberOrStandbySW))
+                    ProgramEnv.Quit(main)
+                End Sub)
+            Assert.Equal({"シャットダウンモード" & vbCrLf & "スタンバイ　ON", "電力連動シャットダウン" & vbCrLf & "ON", "シャットダウンモード" & vbCrLf & "休止　ON"}, notices)
+            Assert.EndsWith("シャットダウン。スタンバイモード　開始", LogLines(env).Last())
+            Assert.Empty(ShutdownCalls(env))
+        End Using
+    End Sub
+
+    ' PL: F_PowerSync (環境設定 電力需給連動) keeps the switch, the threshold (90-99) and the company with its URL; the
+    ' company's usage at the threshold brings DL_CancelWait, then on battery shutdown.exe -s -f.
+    <Fact>
+    Public Sub PowerLinkShutsDownAtTheThreshold()
+        Using env As New ProgramEnv(), power As New Supplies(env, False, 90), server As New PowerCsvServer()
+            server.PointAt()
+            server.Serve(PowerCorpID.KANSAI, PowerCsvServer.Csv(PowerCorpID.KANSAI, 2500, 2400))   ' 96.0%
+            Dim url As String = scdpd.My.MySettings.Default.電力需給状況ファイルURL_関西
+            scdpd.My.MySettings.Default.電力需給状況ファイルURL_関西 = ""
+            Dim waited As String = Nothing
+            ProgramEnv.Run(
+                Sub(dialog)
+                    Dim sync As scdpd.F_PowerSync = TryCast(dialog, scdpd.F_PowerSync)
+                    If sync IsNot Nothing AndAlso Not sync.cbxPowerSync.Checked Then
+                        sync.cbxPowerSync.Checked = True
+                        Assert.Equal((90D, 99D), (sync.numLimit.Minimum, sync.numLimit.Maximum))
+                        sync.numLimit.Value = 96
+                        sync.rdoKansaiden.Checked = True
+                        sync.txtTargetUrl.Text = url
+                        sync.BeginInvoke(New Action(AddressOf sync.btnSave.PerformClick))
+                    ElseIf TypeOf dialog Is scdpd.DL_CancelWait Then
+                        waited = dialog.Text
+                        CType(dialog, scdpd.DL_CancelWait).OK_Button.PerformClick()
+                    ElseIf sync Is Nothing Then
+                        ProgramEnv.Accept(dialog)
+                    End If
+                End Sub,
+                Sub()
+                    Dim main As scdpd.Form1 = StartSettled()
+                    OpenSetting(main, 4)
+                    With scdpd.My.MySettings.Default
+                        Assert.Equal((True, 96D, 2, url), (.IsPowerSync, .需給連動電源OFF閾値, .でんき予報対象電力会社ID, .電力需給状況ファイルURL_関西))
+                    End With
+                    WaitFor(Function() ShutdownCalls(env).Length > 0)
+                    Assert.EndsWith("連動OFFまで0%", main.lblPowerLimit.Text)
+                    ProgramEnv.Quit(main)
+                End Sub)
+            Assert.Equal("待ち処理の実行判断(電力需給率閾値オーバー)", waited)
+            Assert.EndsWith(" -s -f", ShutdownCalls(env).Single())
+        End Using
+    End Sub
+
+    ' PS: each minute bwtAudit1Min shows the battery (line and bar; below 100% on battery a warning); DL_PeekShift
+    ' (環境設定 ピークシフト対策) keeps the switch and the threshold (10-90%), and at the next start, the battery at or
+    ' below it brings DL_CancelWait, then on battery shutdown.exe -s -f.
+    <Fact>
+    Public Sub PeakShiftShutsDownOnALowBattery()
+        Using env As New ProgramEnv(), power As New Supplies(env, False, 20)
+            Dim waited As String = Nothing
+            ProgramEnv.Run(
+                Sub(dialog)
+                    Dim peak As scdpd.DL_PeekShift = TryCast(dialog, scdpd.DL_PeekShift)
+                    If peak IsNot Nothing AndAlso Not peak.cbxPowerOFF.Checked Then
+                        Assert.Equal((10D, 90D), (peak.nudLimit.Minimum, peak.nudLimit.Maximum))
+                        peak.nudLimit.Value = 20
+                        peak.cbxPowerOFF.Checked = True
+                        peak.BeginInvoke(New Action(AddressOf peak.OK_Button.PerformClick))
+                    ElseIf TypeOf dialog Is scdpd.DL_CancelWait Then
+                        waited = dialog.Text
+                        CType(dialog, scdpd.DL_CancelWait).OK_Button.PerformClick()
+                    ElseIf peak Is Nothing Then
+                        ProgramEnv.Accept(dialog)
+                    End If
+                End Sub,
+                Sub()
+                    Dim main As scdpd.Form1 = StartSettled()
+                    WaitFor(Function() main.tspLblBattery.Visible)
+                    Assert.Equal(("残20% 約20分", 20, "バッテリー残量低下"), (main.tspLblBattery.Text, main.tspProgress.Value, main.lblAlarm.Text))
+                    OpenSetting(main, 6)
+                    Assert.Equal((True, 20), (scdpd.My.MySettings.Default.電源で動作中でもバッテリチェックする, scdpd.My.MySettings.Default.バッテリ容量閾値))
+                    ProgramEnv.Quit(main)
+
+                    main = ProgramEnv.StartMain()
+                    WaitFor(Function() ShutdownCalls(env).Length > 0)
+                    Assert.Equal(("残20% 約120分", "バッテリー残量閾値越え"), (main.tspLblBattery.Text, main.lblAlarm.Text))
+                    ProgramEnv.Quit(main)
+                End Sub)
+            Assert.Equal("待ち処理の実行判断(バッテリー残存量閾値オーバー)", waited)
+            Assert.EndsWith(" -s -f", ShutdownCalls(env).Single())
         End Using
     End Sub
 End Class
