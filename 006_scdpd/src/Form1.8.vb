@@ -210,13 +210,13 @@ Partial Public Class Form1
 
             ' ★1分毎にバッテリー情報取得　⇒　終わったらタイマースタート
             Dim INTERVAL As Integer = 60000 ' 1分毎
-            ps = SystemInformation.PowerStatus
 
             While True
                 If bwtAudit1Min.CancellationPending Then
                     e.Cancel = True
                     Exit While
                 Else
+                    ps = SystemInformation.PowerStatus   ' each minute: here it is a reading, where Windows' reads anew at each use
                     Select Case ps.PowerLineStatus
                         Case PowerLineStatus.Online
                             If My.Settings.電源で動作中でもバッテリチェックする Then
