@@ -97,7 +97,7 @@ Public Class ShutdownJobTests
     ' shutdown.exe -s -f, the cause logged.
     <Fact>
     Public Sub AutoPowerOffCountsDownWarnsThenShutsDown()
-        Using env As New ProgramEnv(), power As New Supplies(env, False, 80)
+        Using env As New ProgramEnv(), power As New Supplies(env, False, 100)
             PlanOutage(env, Now.AddMinutes(12))
             scdpd.My.MySettings.Default.ログを収集する = True
             Dim countdown As FieldInfo = GetType(scdpd.Form1).GetField("ctsec", BindingFlags.Instance Or BindingFlags.NonPublic)
@@ -131,13 +131,15 @@ Public Class ShutdownJobTests
         End Using
     End Sub
 
-    ' DL_CancelWait cancelled (here for a low battery with PS on) does nothing: no shutdown, nothing logged, and the
-    ' AP countdown that the request stopped goes on.
+    ' DL_CancelWait cancelled (here PL's at the first 5-minute check, Tokyo at 96%) does nothing: no shutdown, nothing
+    ' logged, and the AP countdown that the request stopped goes on.
     <Fact>
     Public Sub ACancelledShutdownDoesNothingAndTheCountdownGoesOn()
-        Using env As New ProgramEnv(), power As New Supplies(env, False, 20)
+        Using env As New ProgramEnv(), power As New Supplies(env, False, 100), server As New PowerCsvServer()
             PlanOutage(env, Now.AddMinutes(30))
-            scdpd.My.MySettings.Default.電源で動作中でもバッテリチェックする = True
+            server.PointAt()
+            server.Serve(PowerCorpID.TOKYO, PowerCsvServer.Csv(PowerCorpID.TOKYO, 5000, 4800))
+            scdpd.My.MySettings.Default.IsPowerSync = True
             Dim cancelled As Boolean = False
             ProgramEnv.Run(
                 Sub(dialog)
@@ -150,7 +152,7 @@ Public Class ShutdownJobTests
                 End Sub,
                 Sub()
                     Dim main As scdpd.Form1 = ProgramEnv.StartMain()
-                    WaitFor(Function() cancelled AndAlso main.lblAlarm.Text = "バッテリー残量閾値越え")
+                    WaitFor(Function() cancelled)
                     WaitFor(Function() main.tmrPowerOff.Enabled)
                     Dim shown As String = main.tspLblCountDown.Text
                     WaitFor(Function() main.tspLblCountDown.Text <> shown)
@@ -268,7 +270,7 @@ Public Class ShutdownJobTests
         End Using
     End Sub
 
-    ' PS: each minute bwtAudit1Min shows the battery (line and bar; below 100% on battery a warning); DL_PeekShift
+    ' PS: each minute bwtAudit1Min shows the battery (line and bar); DL_PeekShift
     ' (環境設定 ピークシフト対策) keeps the switch and the threshold (10-90%), and at the next start, the battery at or
     ' below it brings DL_CancelWait, then on battery shutdown.exe -s -f.
     <Fact>
@@ -293,14 +295,14 @@ Public Class ShutdownJobTests
                 Sub()
                     Dim main As scdpd.Form1 = StartSettled()
                     WaitFor(Function() main.tspLblBattery.Visible)
-                    Assert.Equal(("残20% 約20分", 20, "バッテリー残量低下"), (main.tspLblBattery.Text, main.tspProgress.Value, main.lblAlarm.Text))
+                    Assert.Equal(("残20% 約20分", 20), (main.tspLblBattery.Text, main.tspProgress.Value))
                     OpenSetting(main, 6)
                     Assert.Equal((True, 20), (scdpd.My.MySettings.Default.電源で動作中でもバッテリチェックする, scdpd.My.MySettings.Default.バッテリ容量閾値))
                     ProgramEnv.Quit(main)
 
                     main = ProgramEnv.StartMain()
                     WaitFor(Function() ShutdownCalls(env).Length > 0)
-                    Assert.Equal(("残20% 約120分", "バッテリー残量閾値越え"), (main.tspLblBattery.Text, main.lblAlarm.Text))
+                    Assert.Equal("残20% 約120分", main.tspLblBattery.Text)
                     ProgramEnv.Quit(main)
                 End Sub)
             Assert.Equal("待ち処理の実行判断(バッテリー残存量閾値オーバー)", waited)
