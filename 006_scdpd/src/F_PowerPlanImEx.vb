@@ -51,7 +51,7 @@ Public Class F_PowerPlanImEx
     Private Sub btnFileSelect_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnFileSelect.Click
         Try
             ofdImport.AddExtension = False
-            ofdImport.InitialDirectory = Environment.SystemDirectory(5)
+            ofdImport.InitialDirectory = Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments)
             ofdImport.Multiselect = False
             ofdImport.Title = "インポートする電源プランファイルの選択"
             If ofdImport.ShowDialog(Me) = System.Windows.Forms.DialogResult.OK Then
