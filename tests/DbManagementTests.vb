@@ -223,7 +223,7 @@ Public Class DbManagementTests
                     ElseIf Not opened.ContainsKey(dialog) Then
                         opened(dialog) = Now
                     ElseIf Now - opened(dialog) > TimeSpan.FromSeconds(2) Then
-                        dialog.Close()   ' the second time once bwtSilent1sec has seen bwtAudit's cancellation
+                        dialog.Close()   ' the second time once bwtSilent1sec has ended with bwtAudit
                     End If
                 End Sub,
                 Sub()

@@ -593,7 +593,7 @@ Partial Public Class Form1
 
             Do
                 Thread.Sleep(1000)
-                If Me.bwtAudit.CancellationPending Then
+                If Me.bwtSilent1sec.CancellationPending Then
                     e.Cancel = True
                     Exit Sub
                 End If

@@ -231,13 +231,13 @@ Partial Public Class Form1
 
         ' RunWorkerAsync throws InvalidOperationException while the worker is busy. This loop
         ' polls every 100 ms until the earlier run has finished.
-        While Me.bwtAudit.IsBusy
+        While Me.bwtAudit.IsBusy OrElse (bwtSilent1sec.IsBusy AndAlso bwtSilent1sec.CancellationPending)   ' bwtAudit cancels it as it ends
             Application.DoEvents()   ' its end is reported on this thread: without this the loop never ends
             Thread.Sleep(100)
         End While
 
         Me.bwtAudit.RunWorkerAsync()
-        If Not bwtSilent1sec.IsBusy Then bwtSilent1sec.RunWorkerAsync()   ' it ends when it sees bwtAudit cancelled
+        If Not bwtSilent1sec.IsBusy Then bwtSilent1sec.RunWorkerAsync()
 
     End Sub
 
