@@ -5,7 +5,7 @@ Imports System.Windows.Forms
 
 Public Class VoiceLogUpdateTests
     ''' <summary>A speech program of the test's own: it writes each argument it gets on a line of said.txt.</summary>
-    Private Shared Function MakeSpeaker(folder As String) As String
+    Friend Shared Function MakeSpeaker(folder As String) As String
         Dim speaker As String = Path.Combine(folder, "speaker.sh")
         File.WriteAllText(speaker, "#!/bin/sh" & vbLf & "printf '%s\n' ""$@"" >> """ & Path.Combine(folder, "said.txt") & """" & vbLf)
         Process.Start("chmod", "+x " & speaker).WaitForExit()
@@ -13,7 +13,7 @@ Public Class VoiceLogUpdateTests
     End Function
 
     ''' <summary>The lines of a file once it holds count of them (the program writes it from another process).</summary>
-    Private Shared Function WaitForLines(file As String, count As Integer, Optional encoding As Encoding = Nothing) As String()
+    Friend Shared Function WaitForLines(file As String, count As Integer, Optional encoding As Encoding = Nothing) As String()
         Dim limit As Date = Now.AddSeconds(10)
         Do
             Dim lines As String() = If(IO.File.Exists(file), IO.File.ReadAllLines(file, If(encoding, Encoding.UTF8)), {})
