@@ -150,7 +150,7 @@ Public Class DL_EditRemoteControl
         Try
             _dbcl = New TcDbClassLite
             _dbcl.Password = "DB_PASSWORD_PLACEHOLDER"
-            _dbcl.FileFullPath = My.Application.Info.DirectoryPath & "\Data\" & "DB_KEIKAKUTEIDEN.sdf"
+            _dbcl.FileFullPath = "\Data\" & "DB_KEIKAKUTEIDEN.sdf"   ' under |DataDirectory|, as the program's other connections
             _dbcl.NewConnection("", "M_SERVERLIST", 1)
 
             _dsServer = New DataSet
