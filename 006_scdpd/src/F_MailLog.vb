@@ -78,14 +78,14 @@ Public Class F_MailLog
                     ' Walk backwards so that each RemoveAt does not shift the indices of rows
                     ' still to be visited.
                     For i = dgvList.Rows.Count - 1 To 0 Step -1
-                        dgvList.Rows.RemoveAt(i)
+                        CType(dgvList.Rows(i).DataBoundItem, DataRowView).Delete()   ' the bound row (Mono's RemoveAt drops only the grid's)
                     Next
                 Else
                     ' Backwards for the same reason: removing row 2 of 5 would move rows 3 and 4
                     ' down to 2 and 3.
                     For i = dgvList.Rows.Count - 1 To 0 Step -1
                         If dgvList.Rows(i).Selected Then
-                            dgvList.Rows.RemoveAt(i)
+                            CType(dgvList.Rows(i).DataBoundItem, DataRowView).Delete()
                         End If
                     Next
                 End If
