@@ -9,7 +9,7 @@ Imports Mono.Data.Sqlite
 ''' <summary>The DB管理 jobs through the program's forms, on a copy of the shipped database.</summary>
 Public Class DbManagementTests
     ''' <summary>Runs statements on the test's database; the rows of the last one, each as "a|b|c".</summary>
-    Private Shared Function Sql(env As ProgramEnv, ParamArray statements As String()) As List(Of String)
+    Friend Shared Function Sql(env As ProgramEnv, ParamArray statements As String()) As List(Of String)
         Dim rows As New List(Of String)
         Using con As New SqliteConnection("Data Source=" & Path.Combine(env.Folder, "Data", "DB_KEIKAKUTEIDEN.sdf"))
             con.Open()

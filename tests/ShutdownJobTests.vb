@@ -21,7 +21,7 @@ Public Class ShutdownJobTests
     End Sub
 
     ''' <summary>The machine's supplies while the test runs: mains plugged in or not, and a battery with its charge (20 Wh used at 10 W).</summary>
-    Private NotInheritable Class Supplies
+    Friend NotInheritable Class Supplies
         Implements IDisposable
 
         Friend Sub New(env As ProgramEnv, online As Boolean, capacity As Integer)
@@ -58,7 +58,7 @@ Public Class ShutdownJobTests
     End Sub
 
     ''' <summary>Lets the program run (its workers report, its timers tick) until done holds.</summary>
-    Private Shared Sub WaitFor(done As Func(Of Boolean))
+    Friend Shared Sub WaitFor(done As Func(Of Boolean))
         Dim limit As Date = Now.AddSeconds(20)
         Do Until done()
             Assert.True(Now < limit, "still waiting after 20 s")
@@ -75,18 +75,18 @@ Public Class ShutdownJobTests
     End Function
 
     ''' <summary>The calls the shutdown stand-in recorded.</summary>
-    Private Shared Function ShutdownCalls(env As ProgramEnv) As String()
+    Friend Shared Function ShutdownCalls(env As ProgramEnv) As String()
         Dim file As String = Path.Combine(env.Folder, "shutdown.log")
         Return If(IO.File.Exists(file), IO.File.ReadAllLines(file), New String() {})
     End Function
 
-    Private Shared Function LogLines(env As ProgramEnv) As String()
+    Friend Shared Function LogLines(env As ProgramEnv) As String()
         Dim file As String = Path.Combine(env.Folder, "scdpd.log")
         Return If(IO.File.Exists(file), IO.File.ReadAllLines(file, Sjis), New String() {})
     End Function
 
     ''' <summary>The item of the settings menu (環境設定) with that value, chosen as a user does.</summary>
-    Private Shared Sub OpenSetting(main As scdpd.Form1, value As Integer)
+    Friend Shared Sub OpenSetting(main As scdpd.Form1, value As Integer)
         Dim box As ComboBox = CType(main.ecmbSysConSelect.Controls(0), ComboBox)
         box.SelectedIndex = main.ecmbSysConSelect.ItemList.Cast(Of ExComboBox.ListData).ToList().FindIndex(Function(li) CInt(li.ItemValue) = value)
         GetType(ComboBox).GetMethod("OnSelectionChangeCommitted", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(box, {EventArgs.Empty})
