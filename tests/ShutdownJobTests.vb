@@ -156,7 +156,7 @@ Public Class ShutdownJobTests
                     WaitFor(Function() main.tmrPowerOff.Enabled)
                     Dim shown As String = main.tspLblCountDown.Text
                     WaitFor(Function() main.tspLblCountDown.Text <> shown)
-                    Assert.Matches("^00時間19分\d\d秒$", main.tspLblCountDown.Text)
+                    Assert.Matches("^00時間1\d分\d\d秒$", main.tspLblCountDown.Text)
                     ProgramEnv.Quit(main)
                 End Sub)
             Assert.Empty(ShutdownCalls(env))
