@@ -90,7 +90,8 @@ Public Class RemoteMailJobTests
             Assert.Matches("^Boss <boss@example.com>\|KT_POFF\|Received from pc \(pc \[192.0.2.7\]\)by mx.example.com; ",
                            DbManagementTests.Sql(env, "SELECT TM_FROM, TM_SUBJECT, TM_HEADER FROM T_MAILLOG").Single())
             Assert.Contains(ShutdownJobTests.LogLines(env), Function(line) line.EndsWith("遠隔操作受信 Boss <boss@example.com>"))
-            Assert.Equal({"保存しました", "待ち処理の実行判断(遠隔操作)"}, said.Skip(said.Count - 2))
+            Assert.Contains("保存しました", said)   ' the worker's 「データがない」 check may come between
+            Assert.Equal("待ち処理の実行判断(遠隔操作)", said.Last())
             Assert.EndsWith(" -s -f", ShutdownJobTests.ShutdownCalls(env).Single())
         End Using
     End Sub
