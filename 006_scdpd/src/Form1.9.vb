@@ -21,8 +21,12 @@ Partial Public Class Form1
     ''' <remarks></remarks>
     Private Sub writeLog(ByVal wmi As C_MailItem)
         Try
+            ' The mail worker's own connection: Form1's _dbcl is the UI thread's, and sharing it lost the row (and
+            ' showed ＤＢエラー) when a poll met the start's reads.
+            Dim dbcl As New TcDbClassLite With {.Password = _dbcl.Password, .FileFullPath = _dbcl.FileFullPath}
+            dbcl.NewConnection("", "", TcDbClassLite.FILETYPE.SQLCE)
             ' Log番号の取得
-            Dim tmID As String = _dbcl.GetNewId("T_MAILLOG", "TM_ID", TcDbClassLite.FILETYPE.SQLCE, TcDbClassLite.TRN_TYPE.NONE)
+            Dim tmID As String = dbcl.GetNewId("T_MAILLOG", "TM_ID", TcDbClassLite.FILETYPE.SQLCE, TcDbClassLite.TRN_TYPE.NONE)
             ' TKMPリーダー作成
             Dim reader As New DRADETEC.Reader.MailReader(wmi.MailData.HeaderStream, False)
             ' From取得
@@ -57,7 +61,7 @@ Partial Public Class Form1
                 tm_DateTime.ToString("yyyy-MM-dd HH:mm:ss") & "')"
 
             ' 実行
-            _dbcl.UpdateData(strSQL, TcDbClassLite.FILETYPE.SQLCE)
+            dbcl.UpdateData(strSQL, TcDbClassLite.FILETYPE.SQLCE)
         Catch ex As Exception
             ' Errors are passed to the caller and not handled here.
             Throw ex
@@ -75,8 +79,9 @@ Partial Public Class Form1
         Try
             ' M_SERVERLIST（迷惑メール発信元DB・・・phishing Websiteism参照：http://www.phishtank.com/stats/)から全レコード取得
             Dim ds As New DataSet
-            _dbcl.NewConnection("", "M_SERVERLIST", TcDbClassLite.FILETYPE.SQLCE)
-            _dbcl.DataAdapterCe.Fill(ds)
+            Dim dbcl As New TcDbClassLite With {.Password = _dbcl.Password, .FileFullPath = _dbcl.FileFullPath}   ' the worker's own, as in writeLog
+            dbcl.NewConnection("", "M_SERVERLIST", TcDbClassLite.FILETYPE.SQLCE)
+            dbcl.DataAdapterCe.Fill(ds)
 
             ' An empty server list always gives False, and no header is read.
             If ds.Tables(0).Rows.Count > 0 Then
