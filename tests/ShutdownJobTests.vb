@@ -113,7 +113,7 @@ Public Class ShutdownJobTests
                     End If
                 End Sub,
                 Sub()
-                    Dim main As scdpd.Form1 = ProgramEnv.StartMain()
+                    Dim main As scdpd.Form1 = StartSettled()   ' its first リセット would set the count back
                     WaitFor(Function() main.tspLblCountDown.Visible)
                     Assert.Matches("^00時間0[12]分\d\d秒$", main.tspLblCountDown.Text)
                     Assert.StartsWith("自動シャットダウンまで", main.tspLblMessage.Text)
