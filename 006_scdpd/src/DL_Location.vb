@@ -5,8 +5,7 @@ Public Class DL_Location
 
     Private Sub OK_Button_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OK_Button.Click
         Try
-            Dim edited As CurrencyManager = CType(BindingContext(dgvList.DataSource), CurrencyManager)   ' Mono's grid leaves its row in edit when a button takes the focus
-            If edited.Position >= 0 AndAlso CType(edited.Current, DataRowView).Row.ItemArray.Any(Function(v) v IsNot DBNull.Value) Then edited.EndCurrentEdit()
+            EndGridRowEdit(dgvList)   ' Mono's grid leaves its row in edit when a button takes the focus
             Dim msgForm As F_AutoCloseMessage
             ' Only Added rows get IDs, counting up from the next free one. If that is 7, two new
             ' rows get 7 and 8.

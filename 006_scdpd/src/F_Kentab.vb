@@ -74,8 +74,7 @@ Public Class F_Kentab
 
     Private Sub btnUpdate_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnUpdate.Click
         Try
-            Dim edited As CurrencyManager = CType(BindingContext(dgvList.DataSource), CurrencyManager)   ' Mono's grid leaves its row in edit when a button takes the focus
-            If edited.Position >= 0 AndAlso CType(edited.Current, DataRowView).Row.ItemArray.Any(Function(v) v IsNot DBNull.Value) Then edited.EndCurrentEdit()
+            EndGridRowEdit(dgvList)   ' Mono's grid leaves its row in edit when a button takes the focus
             ' The returned id must parse as an integer, or CInt throws and nothing is saved. With
             ' 12 returned and two new rows, they get 12 and 13.
             Dim id As String = _conl.GetNewId("M_kentab", "MK_ID", TcDbClassLite.FILETYPE.GENERAL, TcDbClassLite.TRN_TYPE.CREATE)

@@ -271,8 +271,7 @@ Public Partial Class F_scheduler
 
     Private Sub btnUpd_Click(sender As System.Object, e As System.EventArgs) Handles btnUpd.Click
         Try
-            Dim edited As CurrencyManager = CType(BindingContext(dgvList.DataSource), CurrencyManager)   ' Mono's grid leaves its row in edit when a button takes the focus
-            If edited.Position >= 0 AndAlso CType(edited.Current, DataRowView).Row.ItemArray.Any(Function(v) v IsNot DBNull.Value) Then edited.EndCurrentEdit()
+            EndGridRowEdit(dgvList)   ' Mono's grid leaves its row in edit when a button takes the focus
             ' AcceptChangesDuringUpdate marks the saved rows Unchanged, so FormClosing no longer
             ' asks.
             _dbc.DataAdapterCe.AcceptChangesDuringUpdate = True

@@ -73,8 +73,7 @@ Public Class F_scmaster
     Private Sub btnUpdate_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnUpdate.Click
 
         Try
-            Dim edited As CurrencyManager = CType(BindingContext(dgvList.DataSource), CurrencyManager)   ' Mono's grid leaves its row in edit when a button takes the focus
-            If edited.Position >= 0 AndAlso CType(edited.Current, DataRowView).Row.ItemArray.Any(Function(v) v IsNot DBNull.Value) Then edited.EndCurrentEdit()
+            EndGridRowEdit(dgvList)   ' Mono's grid leaves its row in edit when a button takes the focus
             '新規データ向けのID更新
             Dim newid As String = _con.GetNewId("M_SCMASTER", "MS_ID", TcDbClassLite.FILETYPE.SQLCE, TcDbClassLite.TRN_TYPE.NEW_SC)
             Dim row As DataRow

@@ -52,6 +52,15 @@ Module M_Comon
     End Sub
 
     ''' <summary>
+    ''' Ends the edit of the grid's current row, unless it is the grid's untouched new row (all fields empty), which
+    ''' stays out of the table as .NET leaves it.
+    ''' </summary>
+    Public Sub EndGridRowEdit(ByVal grid As DataGridView)
+        Dim edited As CurrencyManager = CType(grid.BindingContext(grid.DataSource), CurrencyManager)
+        If edited.Position >= 0 AndAlso CType(edited.Current, DataRowView).Row.ItemArray.Any(Function(v) v IsNot DBNull.Value) Then edited.EndCurrentEdit()
+    End Sub
+
+    ''' <summary>
     ''' AP共通の音声中止サブ
     ''' </summary>
     ''' <remarks></remarks>
