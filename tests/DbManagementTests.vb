@@ -205,10 +205,11 @@ Public Class DbManagementTests
     End Sub
 
     ' After DB管理 the main window reloads the streets of the chosen town, and the workers that the
-    ' dialog stopped run again, also when it is closed before bwtAudit has seen its cancellation.
+    ' dialog stopped run again, also when it is closed before bwtAudit has seen its cancellation: the
+    ' battery is read again (bwtAudit1Min, once its cancelled minute has run out).
     <Fact>
     Public Sub MainWindowReloadsItsListsAndRestartsItsWorkersAfterDbManagement()
-        Using env As New ProgramEnv()
+        Using env As New ProgramEnv(), power As New ShutdownJobTests.Supplies(env, False, 80)
             scdpd.My.MySettings.Default.マウス無操作時間 = 1   ' so that bwtSilent1sec keeps running
             Sql(env, "INSERT INTO M_ADDRESS VALUES (1, '茨城県', '水戸市', '三の丸', '2', '', '一丁目')")
             Dim opened As New Dictionary(Of Form, DateTime)
@@ -238,6 +239,8 @@ Public Class DbManagementTests
                     main.ecmbSysConSelect.SelectedValue = 2
                     commit.Invoke(menu, {EventArgs.Empty})
                     Assert.True(main.bwtAudit.IsBusy AndAlso main.bwtSilent1sec.IsBusy)
+                    File.WriteAllText(Path.Combine(env.Folder, "power_supply", "BAT0", "capacity"), "50" & vbLf)
+                    ShutdownJobTests.WaitFor(Function() main.tspLblBattery.Text.StartsWith("残50%"), 70)
                     ProgramEnv.Quit(main)
                 End Sub)
         End Using

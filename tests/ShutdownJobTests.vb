@@ -58,10 +58,10 @@ Public Class ShutdownJobTests
     End Sub
 
     ''' <summary>Lets the program run (its workers report, its timers tick) until done holds.</summary>
-    Friend Shared Sub WaitFor(done As Func(Of Boolean))
-        Dim limit As Date = Now.AddSeconds(20)
+    Friend Shared Sub WaitFor(done As Func(Of Boolean), Optional seconds As Integer = 20)
+        Dim limit As Date = Now.AddSeconds(seconds)
         Do Until done()
-            Assert.True(Now < limit, "still waiting after 20 s")
+            Assert.True(Now < limit, "still waiting after " & seconds & " s")
             Application.DoEvents()
             Thread.Sleep(20)
         Loop
@@ -307,6 +307,21 @@ Public Class ShutdownJobTests
                 End Sub)
             Assert.Equal("待ち処理の実行判断(バッテリー残存量閾値オーバー)", waited)
             Assert.EndsWith(" -s -f", ShutdownCalls(env).Single())
+        End Using
+    End Sub
+
+    ' With PT on (and no peak hours to wait for), the minute's report of bwtAudit1Min still shows the battery.
+    <Fact>
+    Public Sub WithThePeakTimePlanOnTheBatteryStillShows()
+        Using env As New ProgramEnv(), power As New Supplies(env, False, 80)
+            scdpd.My.MySettings.Default.ピークタイム用電源プランで動作する = True
+            ProgramEnv.Run(AddressOf ProgramEnv.Accept,
+                Sub()
+                    Dim main As scdpd.Form1 = ProgramEnv.StartMain()
+                    WaitFor(Function() main.tspLblBattery.Visible)
+                    Assert.StartsWith("残80%", main.tspLblBattery.Text)
+                    ProgramEnv.Quit(main)
+                End Sub)
         End Using
     End Sub
 End Class

@@ -225,18 +225,18 @@ Partial Public Class Form1
                             Else
                                 actionMode1 = E_ACTIONMODE.ONLINE_INFO
                             End If
-                            bwtAudit1Min.ReportProgress(10)
+                            bwtAudit1Min.ReportProgress(10, actionMode1)
                         Case PowerLineStatus.Offline
                             '  バッテリー情報取得　⇒　終わったらタイマースタート
                             actionMode1 = E_ACTIONMODE.BATTERY_INFO
-                            bwtAudit1Min.ReportProgress(10)
+                            bwtAudit1Min.ReportProgress(10, actionMode1)
                         Case PowerLineStatus.Unknown
                     End Select
 
                     ' ★ピークタイム電源プランスレッドスタート
                     If My.Settings.ピークタイム用電源プランで動作する AndAlso Not tmrPeekTime.Enabled Then
                         actionMode1 = E_ACTIONMODE.PEEKTIME_POWERPLANTHREAD_START
-                        bwtAudit.ReportProgress(10)
+                        bwtAudit1Min.ReportProgress(10, actionMode1)
                     End If
                     System.Threading.Thread.Sleep(INTERVAL)
                 End If
@@ -252,7 +252,7 @@ Partial Public Class Form1
             If dtpDay.Value.ToString("yyyyMMdd") <> Now.ToString("yyyyMMdd") Then
                 dtpDay.Value = Now
             End If
-            Select Case actionMode1
+            Select Case CType(If(e.UserState, actionMode1), E_ACTIONMODE)   ' the mode sent with the report (actionMode1 is overwritten at once)
                 Case E_ACTIONMODE.PEEKTIME_POWERPLANTHREAD_START
                     StartPeekTimePlan() ' 電源プランスレッドスタート
                 Case Else
@@ -297,6 +297,8 @@ Partial Public Class Form1
     End Sub
 
     Private Sub bwtAudit1Min_RunWorkerCompleted(ByVal sender As System.Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles bwtAudit1Min.RunWorkerCompleted
+        ' cancelled as bwtAudit ended (DB管理), after its minute's sleep: started again once bwtAudit runs again
+        If e.Cancelled AndAlso bwtAudit.IsBusy AndAlso Not bwtAudit.CancellationPending Then bwtAudit1Min.RunWorkerAsync()
 
     End Sub
 

@@ -238,6 +238,7 @@ Partial Public Class Form1
 
         Me.bwtAudit.RunWorkerAsync()
         If Not bwtSilent1sec.IsBusy Then bwtSilent1sec.RunWorkerAsync()
+        If Not bwtAudit1Min.IsBusy Then bwtAudit1Min.RunWorkerAsync()   ' else once its cancelled run ends (bwtAudit1Min_RunWorkerCompleted)
 
     End Sub
 
