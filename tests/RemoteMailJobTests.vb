@@ -135,13 +135,14 @@ Public Class RemoteMailJobTests
     End Sub
 
     ' RC: the switch refuses while a mail setting is empty (here the account); with all of them set it turns RC on and
-    ' the mail worker polls.
+    ' the mail worker polls; OFF stops it.
     <Fact>
     Public Sub TheRCSwitchRefusesWithASettingEmptyElseStartsPolling()
         Using env As New ProgramEnv(), server As New Pop3Responder()
             Configure(server)
             scdpd.My.MySettings.Default.IsRemoteControl = False
             scdpd.My.MySettings.Default.受信アカウント = ""
+            scdpd.My.MySettings.Default.メール問合間隔 = 1
             Dim said As New List(Of String)
             ProgramEnv.Run(Answer(said),
                 Sub()
@@ -153,6 +154,9 @@ Public Class RemoteMailJobTests
                     main.btnRemoteSW.PerformClick()
                     Assert.Equal(("遠隔操作シャットダウン" & vbCrLf & "ON", True), (said.Last(), scdpd.My.MySettings.Default.IsRemoteControl))
                     ShutdownJobTests.WaitFor(Function() server.Commands.ToArray().Contains("QUIT"))
+                    main.btnRemoteSW.PerformClick()
+                    Assert.Equal(("遠隔操作シャットダウン" & vbCrLf & "OFF", False), (said.Last(), scdpd.My.MySettings.Default.IsRemoteControl))
+                    ShutdownJobTests.WaitFor(Function() Not main.bwtMail.IsBusy)
                     ProgramEnv.Quit(main)
                 End Sub)
             Assert.Contains("USER pc", server.Commands)

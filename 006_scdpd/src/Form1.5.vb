@@ -160,6 +160,7 @@ Partial Public Class Form1
                 tooltiptext = "Remote Control（RC）" & vbCrLf & "遠隔操作シャットダウンの、ON/OFFスイッチ" & vbCrLf & "ON"
             Else
                 My.Settings.IsRemoteControl = False
+                If bwtMail.IsBusy Then bwtMail.CancelAsync()   ' as 遠隔操作設定 does; ON starts it again through bwtAudit
                 autoclmsg.lblMessage.Text = "遠隔操作シャットダウン" & vbCrLf & "OFF"
                 btnRemoteSW.Image = My.Resources.Remote_OFF
                 tooltiptext = "Remote Control（RC）" & vbCrLf & "遠隔操作シャットダウンの、ON/OFFスイッチ" & vbCrLf & "OFF"
