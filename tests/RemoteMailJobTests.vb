@@ -134,6 +134,30 @@ Public Class RemoteMailJobTests
         End Using
     End Sub
 
+    ' The spam list (受信ログ) shows its one column, 送信サーバアドレス; a server typed into its new row is stored by 登録
+    ' as one row.
+    <Fact>
+    Public Sub AServerTypedIntoTheSpamListIsStoredAsOneRow()
+        Using env As New ProgramEnv()
+            Dim said As New List(Of String)
+            ProgramEnv.Run(Answer(said),
+                Sub()
+                    Using edit As New scdpd.DL_EditRemoteControl()
+                        edit.Show()
+                        edit.tabMain.SelectTab(2)
+                        Dim list As DataGridView = edit.dgvList
+                        Assert.Equal({"送信サーバアドレス"}, list.Columns.Cast(Of DataGridViewColumn).Where(Function(c) c.Visible).Select(Function(c) c.HeaderText))
+                        Dim cell As Drawing.Rectangle = list.GetCellDisplayRectangle(1, 0, False)
+                        GetType(DataGridView).GetMethod("OnMouseDown", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(list, {New MouseEventArgs(MouseButtons.Left, 1, cell.X + 5, cell.Y + 5, 0)})
+                        list.CurrentCell.Value = "spam.example.net"
+                        edit.btnRegServer.PerformClick()
+                    End Using
+                End Sub)
+            Assert.Equal({"登録しました"}, said)
+            Assert.Equal({"0|spam.example.net"}, DbManagementTests.Sql(env, "SELECT MS_ID, MS_SERVER FROM M_SERVERLIST"))
+        End Using
+    End Sub
+
     ' RC: the switch refuses while a mail setting is empty (here the account); with all of them set it turns RC on and
     ' the mail worker polls; OFF stops it.
     <Fact>

@@ -156,6 +156,7 @@ Public Class DL_EditRemoteControl
             _dsServer = New DataSet
             Me._dbcl.DataAdapterCe.Fill(_dsServer)
 
+            Dim made As IntPtr = dgvList.Handle   ' Mono's grid binds anew, with new columns, when its handle is made (its tab first shown): made before the columns are set
             dgvList.DataSource = _dsServer.Tables(0)
             Dim cellstyle As New DataGridViewCellStyle
 
@@ -178,6 +179,7 @@ Public Class DL_EditRemoteControl
 
     Private Sub btnRegServer_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnRegServer.Click
         Try
+            EndGridRowEdit(dgvList)   ' Mono's grid leaves its row in edit when a button takes the focus
             ' New rows are numbered from the id the database offers, one by one. Ids are Byte, so
             ' a value past 255 raises an overflow that the handler below reports as a database
             ' error.

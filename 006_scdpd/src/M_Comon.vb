@@ -53,11 +53,15 @@ Module M_Comon
 
     ''' <summary>
     ''' Ends the edit of the grid's current row, unless it is the grid's untouched new row (all fields empty), which
-    ''' stays out of the table as .NET leaves it.
+    ''' stays out of the table as .NET leaves it. Mono's grid adds a row twice as its new row is entered: the first,
+    ''' left empty, goes too.
     ''' </summary>
     Public Sub EndGridRowEdit(ByVal grid As DataGridView)
         Dim edited As CurrencyManager = CType(grid.BindingContext(grid.DataSource), CurrencyManager)
         If edited.Position >= 0 AndAlso CType(edited.Current, DataRowView).Row.ItemArray.Any(Function(v) v IsNot DBNull.Value) Then edited.EndCurrentEdit()
+        For Each empty As DataRow In CType(grid.DataSource, DataTable).Select("", "", DataViewRowState.Added).Where(Function(r) r.ItemArray.All(Function(v) v Is DBNull.Value))
+            empty.Delete()
+        Next
     End Sub
 
     ''' <summary>
