@@ -271,11 +271,14 @@ Public Class ShutdownJobTests
     End Sub
 
     ' PS: each minute bwtAudit1Min shows the battery (line and bar); DL_PeekShift
-    ' (環境設定 ピークシフト対策) keeps the switch and the threshold (10-90%), and at the next start, the battery at or
-    ' below it brings DL_CancelWait, then on battery shutdown.exe -s -f.
+    ' (環境設定 ピークシフト対策) keeps the switch and the threshold (10-90%), and at the next minute, the battery at or
+    ' below it brings DL_CancelWait, which says the minutes of the battery line, then on battery shutdown.exe -s -f.
     <Fact>
     Public Sub PeakShiftShutsDownOnALowBattery()
         Using env As New ProgramEnv(), power As New Supplies(env, False, 20)
+            With scdpd.My.MySettings.Default
+                .ST_音声出力する = True : .SofTalkを使う = True : .ST_プログラムパス = VoiceLogUpdateTests.MakeSpeaker(env.Folder)
+            End With
             Dim waited As String = Nothing
             ProgramEnv.Run(
                 Sub(dialog)
@@ -298,15 +301,13 @@ Public Class ShutdownJobTests
                     Assert.Equal(("残20% 約20分", 20), (main.tspLblBattery.Text, main.tspProgress.Value))
                     OpenSetting(main, 6)
                     Assert.Equal((True, 20), (scdpd.My.MySettings.Default.電源で動作中でもバッテリチェックする, scdpd.My.MySettings.Default.バッテリ容量閾値))
-                    ProgramEnv.Quit(main)
-
-                    main = ProgramEnv.StartMain()
+                    main.bwtAudit1Min.ReportProgress(10)   ' the next minute's reading, not waited for
                     WaitFor(Function() ShutdownCalls(env).Length > 0)
-                    Assert.Equal("残20% 約120分", main.tspLblBattery.Text)
                     ProgramEnv.Quit(main)
                 End Sub)
             Assert.Equal("待ち処理の実行判断(バッテリー残存量閾値オーバー)", waited)
             Assert.EndsWith(" -s -f", ShutdownCalls(env).Single())
+            Assert.Contains(File.ReadAllLines(Path.Combine(env.Folder, "said.txt")), Function(line) line.EndsWith("稼働時間限界まで、約20分"))
         End Using
     End Sub
 

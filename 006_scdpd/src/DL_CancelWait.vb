@@ -71,7 +71,6 @@ Public Class DL_CancelWait
     Private Sub DL_CancelWait_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
         Try
             Me.Text = Me.Text & "(" & _Cause & ")"
-            _RemainTime = 0
             ' The label text holds the countdown; each tick parses it back, so it must stay an
             ' integer string.
             lblCount.Text = "60"

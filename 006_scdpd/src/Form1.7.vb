@@ -199,11 +199,11 @@ Partial Public Class Form1
                     _dfm.IsWaitForExit = True
                     _dfm.Cause = GetCauseString(cause)
                     If cause = POFF_CAUSE.BATTERYDOWN Then
-                        If tspLblBattery.Text.Length > 8 Then
-                            ' Drops the first 6 and last 2 characters of the battery label, so a
-                            ' 10-character text leaves the 2 in between. A value that is not
-                            ' numeric gives 0.
-                            Dim wkstr As String = tspLblBattery.Text.Substring(6, tspLblBattery.Text.Length - 8)
+                        If tspLblBattery.Text.Length > 7 Then
+                            ' The minutes of the battery label "残NN% 約M分": the first 6 and the
+                            ' last character dropped, so 残15% 約180分 gives 180. A value that is
+                            ' not numeric gives 0.
+                            Dim wkstr As String = tspLblBattery.Text.Substring(6, tspLblBattery.Text.Length - 7)
                             _dfm.RemainTime = IIf(IsNumeric(wkstr), wkstr, 0)
                         End If
                     End If
