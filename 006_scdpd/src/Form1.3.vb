@@ -418,6 +418,14 @@ Partial Public Class Form1
             Exit Sub
         End Try
     End Sub
+
+    ' 電力会社HPの右クリックメニュー: the selected site in the default browser, as with 既定のブラウザ ticked
+    Private Sub tsmURLDefaultBrowser_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tsmURLDefaultBrowser.Click
+        Dim ticked As Boolean = cbxDefBrowser.Checked
+        cbxDefBrowser.Checked = True
+        ecmbURL_ExSelectionChangeCommitted(sender, e)
+        cbxDefBrowser.Checked = ticked
+    End Sub
 #End Region
 
 #Region "システム設定呼び出し"
