@@ -48,9 +48,8 @@ Public Class ProgramStartTests
         End Using
     End Sub
 
-    ' The tray menu's 表示/非表示 hides the window (showing it again needs a window manager that
-    ' reports it minimised, not there under bare Xvfb), 縮小/標準 switches it between 267 and 488
-    ' pixels high, and 終了 closes it and takes the tray icon away.
+    ' The tray menu's 表示/非表示 hides the window and shows it again, 縮小/標準 switches it between 267
+    ' and 488 pixels high, and 終了 closes it and takes the tray icon away.
     <Fact>
     Public Sub TheTrayMenuHidesAndEndsTheProgramAndTheSizeButtonShrinksTheWindow()
         Using New ProgramEnv()
@@ -60,7 +59,8 @@ Public Class ProgramStartTests
                     Assert.True(main.nfiKeitei.Visible)
                     main.tsmActive.PerformClick()
                     Assert.False(main.Visible)
-                    main.Visible = True
+                    main.tsmActive.PerformClick()
+                    Assert.True(main.Visible)
                     main.btnSize.PerformClick()
                     Assert.Equal((267, "標準"), (main.Height, main.btnSize.Text))
                     main.btnSize.PerformClick()

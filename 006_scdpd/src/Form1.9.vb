@@ -148,7 +148,7 @@ Partial Public Class Form1
     Private Sub tsmActive_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tsmActive.Click
         ' The form is hidden when minimised, so only the tray icon remains. Restoring shows it
         ' first, then sets the state.
-        If Me.WindowState = FormWindowState.Normal Then
+        If Me.Visible AndAlso Me.WindowState = FormWindowState.Normal Then   ' Mono reads a hidden form back as Normal
             Me.WindowState = FormWindowState.Minimized
             Me.Visible = False
         Else
