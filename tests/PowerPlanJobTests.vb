@@ -62,12 +62,12 @@ Public Class PowerPlanJobTests
 
     ' PT: turning it on turns PS off after asking; the peak hours in the company's CSV (an hour ahead) set the
     ' countdown, one tmrPeekTime tick a minute; at the start the peak plan is asked for, at the end the default
-    ' plan, each said and logged; closing the program asks for the default plan again.
+    ' plan, each said and logged; closing the program asks for the default plan again. From 23:00 today's peak
+    ' hours are over: nothing is counted down or switched.
     <Fact>
     Public Sub PeakTimePlanSwitchesAtThePeakHoursOfTheCsv()
-        If Now.Hour = 23 Then Return   ' no peak hour is left today (from 22:00 the peak runs now)
         Using env As New ProgramEnv(), server As New PowerCsvServer()
-            Dim peak As Date = Today.AddHours(Math.Min(Now.Hour + 1, 22))
+            Dim peak As Date = Today.AddHours(Math.Min(Now.Hour + 1, 22))   ' from 22:00 the peak runs now
             server.PointAt()
             server.Serve(PowerCorpID.TOKYO, PowerCsvServer.Csv(PowerCorpID.TOKYO, 5000, 4000, peak.Hour & ":00～" & (peak.Hour + 1) & ":00"))
             Dim said As String = Path.Combine(env.Folder, "said.txt")
@@ -80,11 +80,12 @@ Public Class PowerPlanJobTests
                 .ST_プログラムパス = VoiceLogUpdateTests.MakeSpeaker(env.Folder)
                 .ログを収集する = True
             End With
-            ' minutes left until a time, as the timer counts them (a peak already running: its first tick)
-            Dim ticksUntil = Function(time As Date) Math.Max(1, CInt(Math.Ceiling((time - Now).TotalSeconds / 60)))
+            ' minutes left until a time, as the timer counts them from whole seconds (a peak already running: its first tick)
+            Dim ticksUntil = Function(time As Date) Math.Max(1, CInt(Math.Ceiling(DateDiff(DateInterval.Second, Now, time) / 60)))
             Dim asked As New List(Of String)
             Dim switches As New List(Of Integer)
             Dim startLeast, startMost, endLeast As Integer
+            Dim over As Boolean
             ProgramEnv.Run(Answer(asked, AddressOf ProgramEnv.Accept),
                 Sub()
                     Dim main As scdpd.Form1 = Start(asked)
@@ -93,8 +94,9 @@ Public Class PowerPlanJobTests
                     startLeast = ticksUntil(peak)
                     Assert.Equal({"ピークシフト/バッテリ低下　シャットダウン適用中です。", "ピークタイム連動" & vbCrLf & "電源プラン適用　ON"}, asked)
                     With scdpd.My.MySettings.Default
-                        Assert.Equal((False, True, True), (.電源で動作中でもバッテリチェックする, .ピークタイム用電源プランで動作する, main.tmrPeekTime.Enabled))
+                        Assert.Equal((False, True), (.電源で動作中でもバッテリチェックする, .ピークタイム用電源プランで動作する))
                     End With
+                    over = Not main.tmrPeekTime.Enabled
                     Dim tick As MethodInfo = GetType(Windows.Forms.Timer).GetMethod("OnTick", BindingFlags.NonPublic Or BindingFlags.Instance)
                     Dim ticks As Integer = 0
                     Do While main.tmrPeekTime.Enabled AndAlso ticks < 200
@@ -107,13 +109,18 @@ Public Class PowerPlanJobTests
                     Loop
                     ProgramEnv.Quit(main)
                 End Sub)
-            Assert.Equal(2, switches.Count)
-            Assert.InRange(switches(0), startLeast, startMost)
-            Assert.InRange(switches(1), endLeast, endLeast + 1)
-            Assert.Equal({"/W:　ピークタイム開始。電源プランをピークタイム用に切り替えました。",
-                          "/W:　ピークタイム終了。電源プランをデフォルト用に戻しました。",
-                          "/W:電源管理解放。電源プランをデフォルト用に戻しました。"}, VoiceLogUpdateTests.WaitForLines(said, 3))
-            Assert.Equal({"ピークタイム連動電源プラン切替", "ピークタイム連動電源プラン切替", "デフォルトプラン切戻"}, Logged(env).Skip(1))   ' after ログ作成
+            If over Then
+                Assert.True(Now >= peak.AddHours(1))   ' today's peak hours are over
+            Else
+                Assert.Equal(2, switches.Count)
+                Assert.InRange(switches(0), startLeast, startMost)
+                Assert.InRange(switches(1), endLeast, endLeast + 1)
+            End If
+            Dim voiced As String() = {"/W:　ピークタイム開始。電源プランをピークタイム用に切り替えました。",
+                                      "/W:　ピークタイム終了。電源プランをデフォルト用に戻しました。",
+                                      "/W:電源管理解放。電源プランをデフォルト用に戻しました。"}.Skip(If(over, 2, 0)).ToArray()
+            Assert.Equal(voiced, VoiceLogUpdateTests.WaitForLines(said, voiced.Length))
+            Assert.Equal({"ピークタイム連動電源プラン切替", "ピークタイム連動電源プラン切替", "デフォルトプラン切戻"}.Skip(If(over, 2, 0)), Logged(env).Skip(1))   ' after ログ作成
         End Using
     End Sub
 
