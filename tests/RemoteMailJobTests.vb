@@ -110,8 +110,9 @@ Public Class RemoteMailJobTests
         End Using
     End Sub
 
-    ' A server registered on the spam list (the settings dialog's 登録) right after "by" in the Received header: the
-    ' allowed sender's KT_POFF is logged and left.
+    ' The spam list (the settings dialog's 受信ログ) shows its one column, 送信サーバアドレス; a server typed into its new
+    ' row is stored by 登録 as one row. Right after "by" in the Received header, it makes the allowed sender's KT_POFF
+    ' logged and left.
     <Fact>
     Public Sub AMailByWayOfAListedSpamServerIsLoggedAndLeft()
         Using env As New ProgramEnv(), server As New Pop3Responder(Mail("boss@example.com", "KT_POFF", "from relay (relay [192.0.2.9])" & vbCrLf & vbTab & "by spam.example.org"))
@@ -122,39 +123,20 @@ Public Class RemoteMailJobTests
                     Using edit As New scdpd.DL_EditRemoteControl()
                         edit.Show()
                         edit.tabMain.SelectTab(2)
-                        CType(edit.dgvList.DataSource, DataTable).Rows.Add(Nothing, "spam.example.org")
-                        edit.btnRegServer.PerformClick()
-                    End Using
-                End Sub)
-            Assert.Equal({"登録しました"}, said)
-            PollOnce(server, said)
-            Assert.Single(DbManagementTests.Sql(env, "SELECT TM_ID FROM T_MAILLOG"))
-            Assert.Single(server.Messages)
-            Assert.DoesNotContain(said, Function(s) s.StartsWith("待ち処理"))
-        End Using
-    End Sub
-
-    ' The spam list (受信ログ) shows its one column, 送信サーバアドレス; a server typed into its new row is stored by 登録
-    ' as one row.
-    <Fact>
-    Public Sub AServerTypedIntoTheSpamListIsStoredAsOneRow()
-        Using env As New ProgramEnv()
-            Dim said As New List(Of String)
-            ProgramEnv.Run(Answer(said),
-                Sub()
-                    Using edit As New scdpd.DL_EditRemoteControl()
-                        edit.Show()
-                        edit.tabMain.SelectTab(2)
                         Dim list As DataGridView = edit.dgvList
                         Assert.Equal({"送信サーバアドレス"}, list.Columns.Cast(Of DataGridViewColumn).Where(Function(c) c.Visible).Select(Function(c) c.HeaderText))
                         Dim cell As Drawing.Rectangle = list.GetCellDisplayRectangle(1, 0, False)
                         GetType(DataGridView).GetMethod("OnMouseDown", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(list, {New MouseEventArgs(MouseButtons.Left, 1, cell.X + 5, cell.Y + 5, 0)})
-                        list.CurrentCell.Value = "spam.example.net"
+                        list.CurrentCell.Value = "spam.example.org"
                         edit.btnRegServer.PerformClick()
                     End Using
                 End Sub)
             Assert.Equal({"登録しました"}, said)
-            Assert.Equal({"0|spam.example.net"}, DbManagementTests.Sql(env, "SELECT MS_ID, MS_SERVER FROM M_SERVERLIST"))
+            Assert.Equal({"0|spam.example.org"}, DbManagementTests.Sql(env, "SELECT MS_ID, MS_SERVER FROM M_SERVERLIST"))
+            PollOnce(server, said)
+            Assert.Single(DbManagementTests.Sql(env, "SELECT TM_ID FROM T_MAILLOG"))
+            Assert.Single(server.Messages)
+            Assert.DoesNotContain(said, Function(s) s.StartsWith("待ち処理"))
         End Using
     End Sub
 
