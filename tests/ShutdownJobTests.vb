@@ -41,8 +41,15 @@ Public Class ShutdownJobTests
         End Sub
     End Class
 
-    ''' <summary>The user's saved area 東京都 千代田区 丸の内 一丁目 (group 1-A) with AP on, and that group's outage today from start to 23:59.</summary>
-    Private Shared Sub PlanOutage(env As ProgramEnv, start As Date)
+    ''' <summary>
+    ''' The user's saved area 東京都 千代田区 丸の内 一丁目 (group 1-A) with AP on, and that group's outage today from the
+    ''' whole minute after minutes ahead (the schedule holds HHmm) to 23:59, so more than minutes and at most one more
+    ''' away whatever second it is. The program counts down to the shown day's outages only: where the outage would start
+    ''' less than two minutes before its end, this waits for the new day first.
+    ''' </summary>
+    Private Shared Sub PlanOutage(env As ProgramEnv, minutes As Integer)
+        If Now.AddMinutes(minutes + 3).Date <> Today Then WaitFor(Function() Now.Hour = 0, (minutes + 4) * 60)
+        Dim start As Date = Now.AddMinutes(minutes + 1)
         Using con As New SqliteConnection("Data Source=" & Path.Combine(env.Folder, "Data", "DB_KEIKAKUTEIDEN.sdf")),
               cmd As New SqliteCommand("INSERT INTO M_ADDRESS VALUES (1, '東京都', '千代田区', '丸の内', '1', 'A', '一丁目');" &
                                        "INSERT INTO T_SCHEDULE VALUES (1, @day, @start, '2359', '1', 'A', 0, '東京')", con)
@@ -98,7 +105,7 @@ Public Class ShutdownJobTests
     <Fact>
     Public Sub AutoPowerOffCountsDownWarnsThenShutsDown()
         Using env As New ProgramEnv(), power As New Supplies(env, False, 100)
-            PlanOutage(env, Now.AddMinutes(12))
+            PlanOutage(env, 12)
             scdpd.My.MySettings.Default.ログを収集する = True
             Dim countdown As FieldInfo = GetType(scdpd.Form1).GetField("ctsec", BindingFlags.Instance Or BindingFlags.NonPublic)
             Dim waited As String = Nothing
@@ -136,7 +143,7 @@ Public Class ShutdownJobTests
     <Fact>
     Public Sub ACancelledShutdownDoesNothingAndTheCountdownGoesOn()
         Using env As New ProgramEnv(), power As New Supplies(env, False, 100), server As New PowerCsvServer()
-            PlanOutage(env, Now.AddMinutes(30))
+            PlanOutage(env, 21)
             server.PointAt()
             server.Serve(PowerCorpID.TOKYO, PowerCsvServer.Csv(PowerCorpID.TOKYO, 5000, 4800))
             scdpd.My.MySettings.Default.IsPowerSync = True
@@ -169,7 +176,7 @@ Public Class ShutdownJobTests
     <Fact>
     Public Sub WithinTenMinutesDL_PowerDownTurnsAPOffOrShutsDownAtOnce()
         Using env As New ProgramEnv(), power As New Supplies(env, True, 100)
-            PlanOutage(env, Now.AddMinutes(5))
+            PlanOutage(env, 5)
             scdpd.My.MySettings.Default.シャットダウンをスタンバイモードにする = True
             Dim button As String = "Cancel_Button", asked As String = Nothing
             ProgramEnv.Run(
