@@ -125,6 +125,9 @@ Public Class DradetecImapTests
             Assert.False(client.Connect())
             Assert.False(client.Connected)
             Assert.Equal({"CAPABILITY", "LOGIN ""user"" ""wrong"""}, server.Commands)
+            server.Password = "wrong"                                 ' a refused client can connect again
+            Assert.True(client.Connect())
+            client.Close()
         End Using
         Using server As New ImapResponder(First)
             server.Capabilities = "IMAP4rev1 STARTTLS"
@@ -132,6 +135,9 @@ Public Class DradetecImapTests
             client.AuthenticationProtocol = AuthenticationProtocols.TLS
             Assert.False(client.Connect())                       ' BAD to STARTTLS: no login in plain text
             Assert.Equal({"CAPABILITY", "STARTTLS"}, server.Commands)
+            client.AuthenticationProtocol = AuthenticationProtocols.None
+            Assert.True(client.Connect())
+            client.Close()
         End Using
     End Sub
 End Class

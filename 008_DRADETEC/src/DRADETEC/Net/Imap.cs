@@ -295,7 +295,7 @@ namespace DRADETEC.Net
 			{
 				// Once a download callback has arrived, handlers run through BeginInvoke on the
 				// thread pool, so they may run out of order and must not touch UI state directly.
-				if(item_async) item_data_ProgressChanged.BeginInvoke(this, e, null, null);
+				if(item_async){ foreach(DataReceiveHandler handler in item_data_ProgressChanged.GetInvocationList()) handler.BeginInvoke(this, e, null, null); }
 				else item_data_ProgressChanged(this, e);
 			}
 		}
@@ -347,7 +347,7 @@ namespace DRADETEC.Net
 			// イベント・ハンドラが登録されたら、呼び出す 
 			if(item_header_ProgressChanged != null)
 			{
-				if(item_async) item_header_ProgressChanged.BeginInvoke(this, e, null, null);
+				if(item_async){ foreach(DataReceiveHandler handler in item_header_ProgressChanged.GetInvocationList()) handler.BeginInvoke(this, e, null, null); }
 				else item_header_ProgressChanged(this, e);
 			}
 		}
@@ -395,7 +395,7 @@ namespace DRADETEC.Net
 		protected virtual void OnBodyLoaded(EventArgs e)
 		{
 			// イベント・ハンドラが登録されたら、呼び出す 
-			if(this.item_data_Loaded != null){ item_data_Loaded.BeginInvoke(this, e, null, null); }
+			if(this.item_data_Loaded != null){ foreach(EventHandler handler in item_data_Loaded.GetInvocationList()) handler.BeginInvoke(this, e, null, null); }
 		}
 		
 		private event EventHandler item_header_Loaded;
@@ -441,7 +441,7 @@ namespace DRADETEC.Net
 		protected virtual void OnHeaderLoaded(DataLoadedArgs e)
 		{
 			// イベント・ハンドラが登録されたら、呼び出す 
-			if(item_header_Loaded != null){ item_header_Loaded.BeginInvoke(this, e, null, null); }
+			if(item_header_Loaded != null){ foreach(EventHandler handler in item_header_Loaded.GetInvocationList()) handler.BeginInvoke(this, e, null, null); }
 		}
 
 		private int item_loaded_data_length;
@@ -829,6 +829,7 @@ namespace DRADETEC.Net
 					greeting = item_connection.Connect();
 				}
 			}catch(AuthenticationException){
+				ReleaseConnection();
 				return false;
 			}catch(Exception e){
 				// Rethrowing with "throw e" resets the stack trace to this line.
@@ -841,6 +842,7 @@ namespace DRADETEC.Net
 			if(cc.IsFailed)
 			{
 				item_isConnected = false;
+				ReleaseConnection();
 				return false;
 			}
 			
@@ -854,13 +856,14 @@ namespace DRADETEC.Net
 			       && (int)cc.CheckStartTlsAvailability(st) == 0))
 			{
 				item_connection.Send(st);
-				// If STARTTLS is refused, the connection object is left in place without being
+				// If STARTTLS is refused, the connection object is released without being
 				// marked connected.
-				if(st.IsFailed) return false;
+				if(st.IsFailed){ ReleaseConnection(); return false; }
 				
 				try{
 					item_connection.AuthenticateSsl(new RemoteCertificateValidationCallback(item_connection_CertificateValidation));
 				}catch(AuthenticationException){
+					ReleaseConnection();
 					return false;
 				}
 			}
@@ -900,6 +903,7 @@ namespace DRADETEC.Net
 					if(sc.IsFailed)
 					{
 						item_isConnected = false;
+						ReleaseConnection();
 						return false;
 					}
 				}
@@ -1162,6 +1166,13 @@ namespace DRADETEC.Net
 			item_connection = null;
 		}
 		
+		private void ReleaseConnection()
+		{
+			item_connection.Disconnect();
+			item_connection.Closed -= new EventHandler(KeepAliveTimeout_Event);
+			item_connection = null;
+		}
+		
 		private bool item_connection_CertificateValidation(
 			object sender, 
 			X509Certificate certificate,
@@ -1169,7 +1180,7 @@ namespace DRADETEC.Net
 			SslPolicyErrors sslPolicyErrors)
 		{
 			// Certificates without policy errors are accepted without asking; otherwise
-			// subscribers decide, and with none the certificate is accepted.
+			// subscribers decide, and with none the certificate is rejected.
 			if(sslPolicyErrors == SslPolicyErrors.None) return true;
 			
 			CertificateValidationArgs ev = new CertificateValidationArgs(certificate, chain, sslPolicyErrors);
