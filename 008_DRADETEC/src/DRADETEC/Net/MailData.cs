@@ -25,7 +25,9 @@ namespace DRADETEC.Net
                 // _InvokeFlag chooses delivery: true runs the handler on a thread-pool thread via
                 // BeginInvoke, false runs it on the caller's thread.
                 if (this._InvokeFlag) {
-                    this.HeaderDataReceive.BeginInvoke(this, e, null, null);
+                    foreach (DataReceiveHandler handler in this.HeaderDataReceive.GetInvocationList()) {
+                        handler.BeginInvoke(this, e, null, null);
+                    }
                 } else {
                     this.HeaderDataReceive(this, e);
                 }
@@ -43,7 +45,9 @@ namespace DRADETEC.Net
         {
             if (this.BodyDataReceive != null) {
                 if (this._InvokeFlag) {
-                    this.BodyDataReceive.BeginInvoke(this, e, null, null);
+                    foreach (DataReceiveHandler handler in this.BodyDataReceive.GetInvocationList()) {
+                        handler.BeginInvoke(this, e, null, null);
+                    }
                 } else {
                     this.BodyDataReceive(this, e);
                 }
@@ -60,9 +64,11 @@ namespace DRADETEC.Net
         protected virtual void OnHeaderLoaded(DataLoadedArgs e)
         {
             if (this.HeaderLoaded != null) {
-                // Completion events are always raised asynchronously, and BeginInvoke on a
-                // multicast delegate throws when more than one handler is attached.
-                this.HeaderLoaded.BeginInvoke(this, e, null, null);
+                // Completion events are always raised asynchronously, with one BeginInvoke per
+                // attached handler.
+                foreach (EventHandler handler in this.HeaderLoaded.GetInvocationList()) {
+                    handler.BeginInvoke(this, e, null, null);
+                }
             }
         }
         /// <summary>
@@ -76,7 +82,9 @@ namespace DRADETEC.Net
         protected virtual void OnBodyLoaded(EventArgs e)
         {
             if (this.BodyLoaded != null) {
-                this.BodyLoaded.BeginInvoke(this, e, null, null);
+                foreach (EventHandler handler in this.BodyLoaded.GetInvocationList()) {
+                    handler.BeginInvoke(this, e, null, null);
+                }
             }
         }
 
