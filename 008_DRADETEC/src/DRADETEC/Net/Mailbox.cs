@@ -42,7 +42,10 @@ namespace DRADETEC.Net
 			{
 				if (is_dataforward_only)
 				{
-					DataForward.BeginInvoke(this, e, null,null);
+					foreach (DataForwardHandler handler in DataForward.GetInvocationList())
+					{
+						handler.BeginInvoke(this, e, null, null);
+					}
 				}
 				else
 				{
