@@ -143,6 +143,7 @@ namespace DRADETEC.Pop.Command
 			byte[] result = new byte[asyncBufferSize * 2 + 10]; // Result buffer
 
 			resultLength = 0;
+			int stuffedDot = -1;	// Index in result of the dot kept when a doubled dot was unstuffed
 
 			//==========================================
 			// Until verification of the termination position
@@ -176,6 +177,10 @@ namespace DRADETEC.Pop.Command
 							Array.Resize<byte>(ref result, result.Length * 2);
 						}
 					}
+					else
+					{
+						stuffedDot = resultLength - 1;
+					}
 				}
 
 				//==========================================
@@ -185,6 +190,7 @@ namespace DRADETEC.Pop.Command
 					(result[resultLength - 1] == 0x0A) &&
 					(result[resultLength - 2] == 0x0D) &&
 					(result[resultLength - 3] == 46) &&
+					(stuffedDot != resultLength - 3) &&
 					(result[resultLength - 4] == 0x0A) &&
 					(result[resultLength - 5] == 0x0D))
 				{
