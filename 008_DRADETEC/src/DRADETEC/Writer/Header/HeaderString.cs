@@ -119,7 +119,7 @@ namespace DRADETEC.Writer.Header
             this._HeaderData = Data.Replace("\r", string.Empty).Replace("\n", string.Empty);
 
             //折り返しの空白をタブに置き換えて分割
-            string[] StringSpritData = Data.Replace(MailConstants.FoldingWhitespace, "\t").Split('\t');
+            string[] StringSpritData = this._HeaderData.Replace(MailConstants.FoldingWhitespace, "\t").Split('\t');
 
             //目的単語のフォーマットを作り直す
             //フィールド名に３文字付け足して
