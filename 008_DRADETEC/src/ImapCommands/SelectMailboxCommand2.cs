@@ -63,8 +63,8 @@ namespace ImapCommands
 				mailbox.RecentCount = int.Parse(match.Groups["recent"].Value);
 			}
 
-			// Only an untagged OK line that ends with "UIDs valid" is matched here.
-			regex = new Regex(@"\* OK \[UIDVALIDITY (?<uid>[\d]+)\] UIDs valid");
+			// Only an untagged OK line carrying the UIDVALIDITY response code is matched here.
+			regex = new Regex(@"\* OK \[UIDVALIDITY (?<uid>[\d]+)\]");
 			match = regex.Match(result);
 			if (match.Success)
 			{
