@@ -124,8 +124,8 @@ namespace DRADETEC.Net
         public bool Connection(string Receive, out string Send, out string LogMessage)
         {
             LogMessage = null;
-            // This matches "OK" anywhere in the upper-cased reply, not only as the status word.
-            System.Text.RegularExpressions.Regex okPattern = new System.Text.RegularExpressions.Regex("OK");
+            // This matches "OK" only as the status word after the tag on the last line of the upper-cased reply.
+            System.Text.RegularExpressions.Regex okPattern = new System.Text.RegularExpressions.Regex("^\\S+ OK\\b[^\\r\\n]*[\\r\\n]*\\z", System.Text.RegularExpressions.RegexOptions.Multiline);
             if (!okPattern.IsMatch(Receive.ToUpper()))
             {
                 Send = null;
@@ -1210,8 +1210,12 @@ namespace App.Common
         public void Disconnect()
         {
             // Setting client to null is what ends CommandLoop and EventLoop.
-            if (client != null && client.Connected)
+            if (client != null)
             {
+                if (stream != null)
+                {
+                    stream.Close();
+                }
                 client.Close();
                 client = null;
             }
@@ -1251,7 +1255,9 @@ namespace App.Common
         public void Flush()
         {
             // After clearing, this polls every 100 ms until the queue is empty.
+            System.Threading.Monitor.Enter(commandLock);
             commands.Clear();
+            System.Threading.Monitor.Exit(commandLock);
             while (commands.Count != 0)
             {
                 System.Threading.Thread.Sleep(100);
@@ -1303,7 +1309,7 @@ namespace App.Common
             while (client != null)
             {
                 System.Threading.Monitor.Enter(commandLock);
-                while (commands.Count == 0)
+                while (commands.Count == 0 && client != null)
                 {
                     // When no command arrives within idleSeconds, Closed is raised and the thread
                     // keeps waiting. An idleSeconds of 0 makes each wait time out at once.
@@ -1312,10 +1318,15 @@ namespace App.Common
                         OnClosed(System.EventArgs.Empty);
                     }
                 }
-                System.Threading.Monitor.Exit(commandLock);
-                // The dequeue happens after the lock is released; CommandLoop is the only reader
-                // shown.
+                if (commands.Count == 0)
+                {
+                    System.Threading.Monitor.Exit(commandLock);
+                    break;
+                }
+                // The dequeue happens while the lock is held, so Flush cannot empty the queue
+                // in between.
                 TCommand command = (TCommand)commands.Dequeue();
+                System.Threading.Monitor.Exit(commandLock);
                 // The handlers are attached only while the command runs and removed right after,
                 // so a command object can be reused without double logging.
                 command.MessageSent += new DRADETEC.Net.MessageSendHandler(OnCommandSent);
