@@ -46,7 +46,7 @@ namespace ImapCommands
 		public Processing.ProcessingStage CheckStartTlsAvailability(DataCommandBase Command)
 		{
 			string kind = null;
-			if (Command is NoOpCommand) kind = "STARTTLS";
+			if (Command is StartTlsCommand) kind = "STARTTLS";
 
 			if (kind == null) return Processing.ProcessingStage.NotApplicable;
 

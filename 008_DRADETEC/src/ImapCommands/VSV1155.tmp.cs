@@ -41,25 +41,25 @@ namespace ImapCommands
             }
         }
     }
-    internal class AppendCommand2 : DataCommandBase
+    internal class RenameMailboxCommand : DataCommandBase
     {
         private DRADETEC.Net.Mailbox mailbox;
-        private string message;
-        public AppendCommand2(DRADETEC.Net.Mailbox mailbox, string message) : base(false, true)
+        private string newName;
+        public RenameMailboxCommand(DRADETEC.Net.Mailbox mailbox, string newName) : base(false, true)
         {
             this.mailbox = mailbox;
-            this.message = message;
+            this.newName = newName;
         }
         protected override void ExecuteCommand()
         {
-            string response = Exchange("RENAME " + Quote(mailbox.EncodeName) + " " + Quote(message));
+            string response = Exchange("RENAME " + Quote(mailbox.EncodeName) + " " + Quote(newName));
             Failed = Failed || response == null;
         }
     }
-    internal class SelectCommand2 : DataCommandBase
+    internal class DeleteMailboxCommand : DataCommandBase
     {
         private DRADETEC.Net.Mailbox mailbox;
-        public SelectCommand2(DRADETEC.Net.Mailbox mailbox) : base(false, true)
+        public DeleteMailboxCommand(DRADETEC.Net.Mailbox mailbox) : base(false, true)
         {
             this.mailbox = mailbox;
         }

@@ -2,10 +2,10 @@ namespace App.State
 {
 	class ConnectionContext
 	{
-		private ConnectionState FlagEnum;
+		private ConnectionState state;
 		public ConnectionContext()
 		{
-			this.FlagEnum = new ConnectionState();
+			this.state = new ConnectionState();
 		}
 
 		/// <summary>
@@ -13,7 +13,7 @@ namespace App.State
 		/// </summary>
 		public ImapCommands.DataCommandBase SelectMailbox(DRADETEC.Net.Mailbox mailbox)
 		{
-			return new ImapCommands.SelectMailboxCommand2(FlagEnum, mailbox);
+			return new ImapCommands.SelectMailboxCommand(state, mailbox);
 		}
 
 		/// <summary>
@@ -21,8 +21,8 @@ namespace App.State
 		/// </summary>
 		public ImapCommands.DataCommandBase Mailbox_GetInformation(DRADETEC.Net.Mailbox mailbox)
 		{
-			FlagEnum.CurrentId = -1;
-			return new ImapCommands.SelectMailboxCommand2(FlagEnum, mailbox);
+			state.CurrentId = -1;
+			return new ImapCommands.SelectMailboxCommand(state, mailbox);
 		}
 	}
 }

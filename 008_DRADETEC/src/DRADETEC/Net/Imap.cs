@@ -847,7 +847,7 @@ namespace DRADETEC.Net
 			}
 			
 			//TLSに対応しているかの確認
-			NoOpCommand st = new NoOpCommand();
+			StartTlsCommand st = new StartTlsCommand();
 			
 			// TLS always upgrades; TryTLS upgrades only when the capability check reports a result
 			// of zero for STARTTLS availability.
@@ -1088,7 +1088,7 @@ namespace DRADETEC.Net
 
 				// The name is converted to the modified UTF-7 form that IMAP uses for mailbox
 				// names before it is sent.
-				SelectMailboxCommand create = new SelectMailboxCommand(Mailbox.EncodeModifiedUtf7(name));
+				CreateMailboxCommand create = new CreateMailboxCommand(Mailbox.EncodeModifiedUtf7(name));
 					
 				item_connection.Send(create);
 				if(create.IsSecure || create.IsFailed) return false;

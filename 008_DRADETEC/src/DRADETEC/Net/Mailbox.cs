@@ -325,7 +325,7 @@ namespace DRADETEC.Net
 			string encoded_name = EncodeModifiedUtf7(name);
 
 			DataCommandBase getInfoCommand = Client.Session.Mailbox_GetInformation(this);
-			AppendCommand2 reMailboxCommand = new AppendCommand2(this, encoded_name);
+			RenameMailboxCommand reMailboxCommand = new RenameMailboxCommand(this, encoded_name);
 			
 			CompositeCommand groupCommand = new CompositeCommand(false, true, new DataCommandBase[] { getInfoCommand, reMailboxCommand });
 			
@@ -365,7 +365,7 @@ namespace DRADETEC.Net
 				return false;
 			}
 
-			SelectCommand2 deMailboxCommand = new SelectCommand2(this);
+			DeleteMailboxCommand deMailboxCommand = new DeleteMailboxCommand(this);
 			
 			Client.SendCommand(deMailboxCommand);
 			if (deMailboxCommand.IsSecure || deMailboxCommand.IsFailed)

@@ -5,7 +5,7 @@ namespace ImapCommands
 	/// <summary>
 	/// STARTTLSの通知を受け持ちます。
 	/// </summary>
-	internal class NoOpCommand : DataCommandBase
+	internal class StartTlsCommand : DataCommandBase
 	{
 		private List<string> lines;
 
@@ -15,7 +15,7 @@ namespace ImapCommands
 			private set { lines = value; }
 		}
 
-		public NoOpCommand()
+		public StartTlsCommand()
 			: base(false, true)
 		{
 		}
