@@ -65,6 +65,7 @@ Public Class LibraryTests
         Assert.Equal("平成5", d.GetGengoAndYear(#3/12/1993#, False))
         Assert.Equal("----", d.GetGengoAndYear("123"))
         Assert.Equal("----", New C_Date(New List(Of String)({"昭和"})).GetGengoAndYear(#3/12/1993#))
+        Assert.Equal("平成05", New C_Date().GetGengoAndYear(#3/12/1993#))
     End Sub
 
     <Fact>

@@ -12,6 +12,10 @@ Public Class C_Date
         _GengoList.Add("大正")
         _GengoList.Add("昭和")
         _GengoList.Add("平成")
+        Dim Gengo As New System.Globalization.JapaneseCalendar
+        If Gengo.Eras.Length > 4 Then
+            _GengoList.Add("令和")
+        End If
     End Sub
     ''' <summary>
     ''' Names must be listed oldest era first, one for each era the calendar knows.
