@@ -14,15 +14,17 @@ Public Class C_SortObjectAuto
             ' The no-argument constructor allows any non-negative Int32 key. range gives 0 to
             ' range-1, and min/max gives min to max-1. A min of 0 takes the range branch with the
             ' same result. A range of zero or less falls back to Next().
-            If _rndRange > 0 Then
-                If _rndMin <> 0 Then
-                    _compareKey = _rnd.Next(_rndMin, _rndMax)
+            SyncLock _rnd
+                If _rndRange > 0 Then
+                    If _rndMin <> 0 Then
+                        _compareKey = _rnd.Next(_rndMin, _rndMax)
+                    Else
+                        _compareKey = _rnd.Next(_rndRange)
+                    End If
                 Else
-                    _compareKey = _rnd.Next(_rndRange)
+                    _compareKey = _rnd.Next()
                 End If
-            Else
-                _compareKey = _rnd.Next()
-            End If
+            End SyncLock
         End Set
     End Property
 
@@ -33,21 +35,21 @@ Public Class C_SortObjectAuto
     End Property
 
     Public Sub New()
-        _rnd = New Random(Date.Now.Millisecond)
+        _rnd = _sharedRnd
         _rndRange = 0
         _rndMin = 0
         _rndMax = 0
     End Sub
 
     Public Sub New(ByVal range As Integer)
-        _rnd = New Random()
+        _rnd = _sharedRnd
         _rndMin = 0
         _rndMax = 0
         _rndRange = range
     End Sub
 
     Public Sub New(ByVal min As Integer, ByVal max As Integer)
-        _rnd = New Random()
+        _rnd = _sharedRnd
         _rndMin = min
         _rndMax = max
         _rndRange = _rndMax - _rndMin
@@ -63,6 +65,7 @@ Public Class C_SortObjectAuto
 
     Private _obj As Object
     Private _compareKey As Integer
+    Private Shared ReadOnly _sharedRnd As New Random()
     Private _rnd As Random
     Private _rndRange As Integer
     Private _rndMin As Integer
