@@ -39,7 +39,7 @@ Public Class LibraryTests
     <Fact>
     Public Sub ValueConverterRules()
         Assert.Equal("", C_ValueConverter.Null2Space(DBNull.Value))
-        Assert.Equal("", C_ValueConverter.Null2Space("東京"))
+        Assert.Equal("東京", C_ValueConverter.Null2Space("東京"))
         Assert.Equal("110", C_ValueConverter.Null2Space("110"))
         Assert.Equal(0, C_ValueConverter.Null2Int0(Nothing))
         Assert.Equal(0, C_ValueConverter.Null2Int0("abc"))

@@ -1,6 +1,6 @@
 ''' <summary>
-''' C_ValueConverter for text: Null2Space keeps any text, where C_ValueConverter's keeps only
-''' numeric values. The other Null2* functions are C_ValueConverter's.
+''' C_ValueConverter for text: Null2Space keeps any value as text, where C_ValueConverter's keeps
+''' only strings and numeric values. The other Null2* functions are C_ValueConverter's.
 ''' </summary>
 Public Class C_StringConverter
     Inherits C_ValueConverter

@@ -16,7 +16,7 @@ Public Class C_ValueConverter
         End If
 
         ''string
-        If IsNumeric(inObj) Then
+        If IsNumeric(inObj) OrElse TypeOf inObj Is String Then
             Return inObj
         End If
 
