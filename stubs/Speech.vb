@@ -23,6 +23,7 @@ Namespace Microsoft.Speech.Synthesis
     End Class
 
     Public Class SpeechSynthesizer
+        Implements IDisposable
         Private _output As Stream
         Public Property Rate As Integer
         Public Property Volume As Integer = 100
@@ -51,6 +52,10 @@ Namespace Microsoft.Speech.Synthesis
             w.Write(System.Text.Encoding.ASCII.GetBytes("data")) : w.Write(samples)
             w.Write(Enumerable.Repeat(CByte(128), samples).ToArray())
             w.Flush()
+        End Sub
+
+        ' It holds nothing to release; the stream belongs to the caller.
+        Public Sub Dispose() Implements IDisposable.Dispose
         End Sub
     End Class
 

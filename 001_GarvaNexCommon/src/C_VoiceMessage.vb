@@ -110,86 +110,93 @@ Public Class C_VoiceMessage
             msg = RegWord(msg)
             msg = ExchVoiceSpell(msg)
 
-            Dim VoiceProcess As New Process
+            Using VoiceProcess As New Process
 
-            Dim cmdArray As String() = Nothing
+                Dim cmdArray As String() = Nothing
 
-            If _IsInnerVoice Then
-                Dim generator As New SpeechSynthesizer
-                ' Only the first installed voice for the UI culture is checked. If it is not
-                ' ja-JP, nothing is spoken; if the list is empty, the default voice is used.
-                For Each cVoiceInstanle As InstalledVoice In generator.GetInstalledVoices(CultureInfo.InstalledUICulture)
+                If _IsInnerVoice Then
+                    Using generator As New SpeechSynthesizer
+                        ' Only the first installed voice for the UI culture is checked. If it is not
+                        ' ja-JP, nothing is spoken; if the list is empty, the default voice is used.
+                        For Each cVoiceInstanle As InstalledVoice In generator.GetInstalledVoices(CultureInfo.InstalledUICulture)
 
-                    generator.SelectVoice(cVoiceInstanle.VoiceInfo.Name)
-                    If cVoiceInstanle.VoiceInfo.Culture.Name = "ja-JP" Then
-                        Exit For
+                            generator.SelectVoice(cVoiceInstanle.VoiceInfo.Name)
+                            If cVoiceInstanle.VoiceInfo.Culture.Name = "ja-JP" Then
+                                Exit For
+                            Else
+                                Return
+                            End If
+
+                        Next
+                        '''メッセージの作成
+                        Dim promptBuilder As New PromptBuilder
+
+                        ' The wave is rendered into memory first. Play is asynchronous, so _spl is kept
+                        ' for VoiceStop.
+                        If _spl IsNot Nothing Then
+                            _spl.Stop()
+                            If _spl.Stream IsNot Nothing Then _spl.Stream.Dispose()
+                            _spl.Dispose()
+                        End If
+                        _spl = New System.Media.SoundPlayer
+                        _spl.Stream = New MemoryStream
+                        promptBuilder.AppendText(msg)
+
+                        ' Rate must be -10 to 10 and volume 0 to 100. Outside those ranges _Exception is
+                        ' set and nothing is spoken.
+                        Select Case _InnerVoiceRate
+                            Case -10 To 10  '範囲内の時
+                                generator.Rate = _InnerVoiceRate
+                            Case Else
+                                _Exception = New Exception("Rate out of Range (-10 to 10)")
+                                Return
+
+                        End Select
+
+                        Select Case _InnerVoiceVolume
+                            Case 0 To 100  '範囲内の時
+                                generator.Volume = _InnerVoiceVolume
+                            Case Else
+                                _Exception = New Exception("Volume out of Range (0 to 100)")
+                                Return
+
+                        End Select
+
+                        ' Configure the audio output. 
+                        generator.SetOutputToWaveStream(_spl.Stream)
+
+                        ' Speak a string.
+                        generator.Speak(promptBuilder)
+
+                        ' Rewinds to the start of the written wave so that playback begins at its header.
+                        _spl.Stream.Position = 0
+                        _spl.Play()
+                    End Using
+
+                Else
+                    Dim processArgs As String = ""
+                    ' A missing Path returns without speaking. The message is passed after OptionParam
+                    ' as /W:text.
+                    If File.Exists(_Path) Then
+                        processArgs = (_Option & " /W:" & msg).Trim
                     Else
                         Return
                     End If
 
-                Next
-                '''メッセージの作成
-                Dim promptBuilder As New PromptBuilder
+                    ''''Process実行
+                    VoiceProcess.StartInfo.Arguments = processArgs
+                    VoiceProcess.StartInfo.FileName = _Path
+                    VoiceProcess.Start()
+                    If _IsWait = True Then
+                        ' Waits at most 5 seconds; after that the process keeps running on its own.
+                        VoiceProcess.WaitForExit(5000)
+                    End If
 
-                ' The wave is rendered into memory first. Play is asynchronous, so _spl is kept
-                ' for VoiceStop.
-                _spl = New System.Media.SoundPlayer
-                _spl.Stream = New MemoryStream
-                promptBuilder.AppendText(msg)
-
-                ' Rate must be -10 to 10 and volume 0 to 100. Outside those ranges _Exception is
-                ' set and nothing is spoken.
-                Select Case _InnerVoiceRate
-                    Case -10 To 10  '範囲内の時
-                        generator.Rate = _InnerVoiceRate
-                    Case Else
-                        _Exception = New Exception("Rate out of Range (-10 to 10)")
-                        Return
-
-                End Select
-
-                Select Case _InnerVoiceVolume
-                    Case 0 To 100  '範囲内の時
-                        generator.Volume = _InnerVoiceVolume
-                    Case Else
-                        _Exception = New Exception("Volume out of Range (0 to 100)")
-                        Return
-
-                End Select
-
-                ' Configure the audio output. 
-                generator.SetOutputToWaveStream(_spl.Stream)
-
-                ' Speak a string.
-                generator.Speak(promptBuilder)
-
-                ' Rewinds to the start of the written wave so that playback begins at its header.
-                _spl.Stream.Position = 0
-                _spl.Play()
-
-            Else
-                Dim processArgs As String = ""
-                ' A missing Path returns without speaking. The message is passed after OptionParam
-                ' as /W:text.
-                If File.Exists(_Path) Then
-                    processArgs = (_Option & " /W:" & msg).Trim
-                Else
-                    Return
                 End If
 
-                ''''Process実行
-                VoiceProcess.StartInfo.Arguments = processArgs
-                VoiceProcess.StartInfo.FileName = _Path
-                VoiceProcess.Start()
-                If _IsWait = True Then
-                    ' Waits at most 5 seconds; after that the process keeps running on its own.
-                    VoiceProcess.WaitForExit(5000)
-                End If
-
-            End If
 
 
-
+            End Using
         Catch ex As Exception
         End Try
 
@@ -207,57 +214,58 @@ Public Class C_VoiceMessage
                                                Optional ByVal isWait As Boolean = False) As Boolean
 
         Try
-            Dim generator As New SpeechSynthesizer
-            For Each cVoiceInstanle As InstalledVoice In generator.GetInstalledVoices(CultureInfo.InstalledUICulture)
+            Using generator As New SpeechSynthesizer
+                For Each cVoiceInstanle As InstalledVoice In generator.GetInstalledVoices(CultureInfo.InstalledUICulture)
 
-                generator.SelectVoice(cVoiceInstanle.VoiceInfo.Name)
-                If cVoiceInstanle.VoiceInfo.Culture.Name = "ja-JP" Then
-                    Exit For
+                    generator.SelectVoice(cVoiceInstanle.VoiceInfo.Name)
+                    If cVoiceInstanle.VoiceInfo.Culture.Name = "ja-JP" Then
+                        Exit For
+                    Else
+                        Exit Function
+                    End If
+
+                Next
+
+                Select Case rate
+                    Case -10 To 10  '範囲内の時
+                        generator.Rate = rate
+                    Case Else
+                        Return False
+
+                End Select
+
+                Select Case vol
+                    Case 0 To 100  '範囲内の時
+                        generator.Volume = vol
+                    Case Else
+                        Return False
+
+                End Select
+
+
+                Dim promptBuilder As New PromptBuilder
+                Dim spl As New SoundPlayer
+                spl.Stream = New MemoryStream
+
+                promptBuilder.AppendText(msg)
+
+                ' Configure the audio output. 
+                generator.SetOutputToWaveStream(spl.Stream)
+                ' Speak a string.
+                generator.Speak(promptBuilder)
+
+                spl.Stream.Position = 0
+
+                If isWait Then
+                    ' Blocks until playback ends.
+                    spl.PlaySync()
                 Else
-                    Exit Function
+                    spl.Play()
                 End If
 
-            Next
-
-            Select Case rate
-                Case -10 To 10  '範囲内の時
-                    generator.Rate = rate
-                Case Else
-                    Return False
-
-            End Select
-
-            Select Case vol
-                Case 0 To 100  '範囲内の時
-                    generator.Volume = vol
-                Case Else
-                    Return False
-
-            End Select
-
-
-            Dim promptBuilder As New PromptBuilder
-            Dim spl As New SoundPlayer
-            spl.Stream = New MemoryStream
-
-            promptBuilder.AppendText(msg)
-
-            ' Configure the audio output. 
-            generator.SetOutputToWaveStream(spl.Stream)
-            ' Speak a string.
-            generator.Speak(promptBuilder)
-
-            spl.Stream.Position = 0
-
-            If isWait Then
-                ' Blocks until playback ends.
-                spl.PlaySync()
-            Else
-                spl.Play()
-            End If
-
-            spl.Dispose()
-            spl = Nothing
+                spl.Dispose()
+                spl = Nothing
+            End Using
 
             Return True
         Catch ex As Exception
@@ -377,7 +385,7 @@ Public Class C_VoiceMessage
                         TextData, fileEncoding)
 
         Catch ex As Exception
-
+            Throw
         End Try
     End Sub
 
@@ -446,7 +454,10 @@ Public Class C_VoiceMessage
             ' The file is rewritten at most once per message, and only when a marker registered a
             ' word.
             If isDirty Then
-                ExportWordDB()
+                Try
+                    ExportWordDB()
+                Catch ex As Exception
+                End Try
             End If
 
             Return rtnStr
