@@ -67,10 +67,11 @@ Public Class TcLogManager
 
             ' FileMode.Open throws if the XML is missing. The exception propagates, so no
             ' instance is created without a loaded config.
-            Dim fs As New FileStream(xmlPath, FileMode.Open, FileAccess.Read, FileShare.Read)
+            Using fs As New FileStream(xmlPath, FileMode.Open, FileAccess.Read, FileShare.Read)
 
-            _config = CType(serializer.Deserialize(fs), C_LogConfig)
-            fs.Close()
+                _config = CType(serializer.Deserialize(fs), C_LogConfig)
+                fs.Close()
+            End Using
 
         Catch ex As Exception
             Throw ex
@@ -110,10 +111,11 @@ Public Class TcLogManager
 
             ' FileMode.Create truncates an existing config, so the whole _config replaces the
             ' file's contents.
-            Dim fs = New FileStream(xmlPath, FileMode.Create)
-            serializer.Serialize(fs, _config)
+            Using fs = New FileStream(xmlPath, FileMode.Create)
+                serializer.Serialize(fs, _config)
 
-            fs.Close()
+                fs.Close()
+            End Using
         Catch ex As Exception
             Throw ex
         End Try
@@ -194,11 +196,12 @@ Public Class TcLogManager
                     EventLog.CreateEventSource(sourceName, "Application")
                 End Try
 
-                Dim e1 As New EventLog()
-                e1.Source = sourceName
-                ' evGId becomes the event category. CShort throws outside -32768..32767, and
-                ' that error ends up in WriteLog's fallback file.
-                e1.WriteEntry(msg, EventLogEntryType.Error, evId, CShort(evGId))
+                Using e1 As New EventLog()
+                    e1.Source = sourceName
+                    ' evGId becomes the event category. CShort throws outside -32768..32767, and
+                    ' that error ends up in WriteLog's fallback file.
+                    e1.WriteEntry(msg, EventLogEntryType.Error, evId, CShort(evGId))
+                End Using
             Else
                 Dim nowVal As DateTime = Now()
 
@@ -208,9 +211,11 @@ Public Class TcLogManager
                 If File.Exists(Path.Combine(_config.FolderPath, _config.FileName)) Then
                     sw = New System.IO.StreamWriter(Path.Combine(_config.FolderPath, _config.FileName), True, System.Text.Encoding.GetEncoding("shift_jis"))
 
-                    sw.WriteLine(nowVal.ToString("yyyy_MMdd_HHmmss ") & msg)
+                    Using sw
+                        sw.WriteLine(nowVal.ToString("yyyy_MMdd_HHmmss ") & msg)
 
-                    sw.Close()
+                        sw.Close()
+                    End Using
                 Else
                     ' A new named file starts with a timestamped creation line before the
                     ' message.
