@@ -34,7 +34,9 @@ Public Class LibraryDbTests
     <Fact>
     Public Sub UpdateDataRunsTheBitAndConcatenationDialect()
         TestDb.Create(SCHEDULE, "INSERT INTO T_SCHEDULE VALUES(1,'0101',1)", "INSERT INTO T_SCHEDULE VALUES(2,'0102',1)")
-        Assert.Equal(1, Connect("").UpdateData("UPDATE T_SCHEDULE SET TS_DISC = 'False' WHERE TS_DISC='True' AND TS_SCDAY LIKE '0101'"))
+        Dim db As TcDbClassLite = Connect("")
+        Assert.Equal(1, db.UpdateData("UPDATE T_SCHEDULE SET TS_DISC = 'False' WHERE TS_DISC='True' AND TS_SCDAY LIKE '0101'"))
+        Assert.Equal(0, db.UpdateData("UPDATE T_SCHEDULE SET TS_DISC = 'False' WHERE TS_DISC='True' AND TS_SCDAY LIKE '0101'"))
         Assert.Equal(1, Connect("").SelectData("SELECT * FROM T_SCHEDULE WHERE TS_DISC = 'True'").Tables(0).Rows.Count)
 
         Dim st As DataSet = Connect("").SelectData("SELECT substring(TS_SCDAY,1,2) + ':' + substring(TS_SCDAY,3,2) AS ST FROM T_SCHEDULE WHERE TS_ID = 2")
@@ -62,6 +64,7 @@ Public Class LibraryDbTests
         TestDb.Create(SCHEDULE)
         Assert.Null(Connect("").SelectData("SELECT * FROM NO_TABLE"))
         Assert.Equal(-1, Connect("").UpdateData("INSERT INTO NO_TABLE VALUES(1)"))
+        Assert.Equal("", Connect("").GetNewId("NO_TABLE", "ID"))
         Dim db As New TcDbClassLite()
         Assert.Throws(Of Exception)(Sub() db.NewConnection("", "T_SCHEDULE"))
         db.FileFullPath = "\Data\missing.sdf"

@@ -428,8 +428,9 @@ Public Class TcDbClassLite
 					_dataAdapterXls.Fill(tDataSet)
 				Case FILETYPE.OLEDB_CSV
 					cmdcsv = New OleDbCommand(query, _connectionCsv)
+					If trnType = TRN_TYPE.AUTO Then cmdcsv.Transaction = _TransactionCsv
 
-					_connectionCsv.Open()
+					If _connectionCsv.State <> ConnectionState.Open Then _connectionCsv.Open()
 					_dataAdapterCsv.SelectCommand = cmdcsv
 					_dataAdapterCsv.Fill(tDataSet)
 			End Select
@@ -556,7 +557,7 @@ Public Class TcDbClassLite
 				Case FILETYPE.SDF
 					If trnType = TRN_TYPE.NORMAL Then
 						cmd = New SqlCeCommand(sql, _connectionCe)
-						_connectionCe.Open()
+						If _connectionCe.State <> ConnectionState.Open Then _connectionCe.Open()
 						_dataAdapterCe.SelectCommand = cmd
 					Else
 						_cmdAuto.CommandText = sql
@@ -565,13 +566,13 @@ Public Class TcDbClassLite
 					_dataAdapterCe.Fill(tDataSet, "ALL")
 				Case FILETYPE.OLEDB_XLS
 					cmdXls = New OleDbCommand(sql, _connectionXls)
-					_connectionXls.Open()
+					If _connectionXls.State <> ConnectionState.Open Then _connectionXls.Open()
 					_dataAdapterXls.SelectCommand = cmdXls
 					_dataAdapterXls.Fill(tDataSet, "ALL")
 
 				Case FILETYPE.OLEDB_CSV
 					cmdcsv = New OleDbCommand(sql, _connectionCsv)
-					_connectionCsv.Open()
+					If _connectionCsv.State <> ConnectionState.Open Then _connectionCsv.Open()
 					_dataAdapterCsv.SelectCommand = cmdcsv
 					_dataAdapterCsv.Fill(tDataSet, "ALL")
 			End Select
@@ -630,9 +631,9 @@ Public Class TcDbClassLite
 				End Select
 			End If
 		End Try
-		' This is reached only after an exception. It returns retInt as it stood, which is "0"
-		' unless the scan had already counted up.
-		Return retInt.ToString()
+		' This is reached only after an exception. It returns an empty string, as when no ID is
+		' available.
+		Return ""
 	End Function
 
 
@@ -691,6 +692,9 @@ Public Class TcDbClassLite
 				upRows = -1
 			End Try
 		Finally
+			If type = FILETYPE.SDF AndAlso _connectionCe IsNot Nothing AndAlso _connectionCe.State = ConnectionState.Open Then
+				_connectionCe.Close()
+			End If
 		End Try
 		Return upRows
 	End Function
@@ -737,7 +741,7 @@ Public Class TcDbClassLite
 					Else
 						If tblName <> "" Then '更新調整 テーブル　変更
 
-							_dataAdapterCe.Dispose()
+							If _dataAdapterCe IsNot Nothing Then _dataAdapterCe.Dispose()
 							_dataAdapterCe = New SqlCeDataAdapter("SELECT * FROM " & tblName, _connectionCe)
 							_comandBuilderCe = New SqlCeCommandBuilder(_dataAdapterCe)
 
@@ -855,7 +859,7 @@ Public Class TcDbClassLite
 			End Select
 		Catch ex As Exception
 			' On failure, open connections of every type are closed and False is returned.
-			If _cmdAuto.Connection IsNot Nothing Then
+			If _cmdAuto IsNot Nothing AndAlso _cmdAuto.Connection IsNot Nothing Then
 				If _cmdAuto.Connection.State = ConnectionState.Open Then
 					_cmdAuto.Connection.Close()
 				End If
@@ -992,20 +996,24 @@ Public Class TcDbClassLite
 			Return True
 		Catch ex As Exception
 
-			Select Case type
-				Case FILETYPE.SDF
-					If _cmdAuto.Transaction IsNot Nothing Then
-						_cmdAuto.Transaction.Rollback()
-					End If
-				Case FILETYPE.OLEDB_XLS
-					If _TransactionXls IsNot Nothing Then
-						_TransactionXls.Rollback()
-					End If
-				Case FILETYPE.OLEDB_CSV
-					If _TransactionCsv IsNot Nothing Then
-						_TransactionCsv.Rollback()
-					End If
-			End Select
+			Try
+				Select Case type
+					Case FILETYPE.SDF
+						If _cmdAuto.Transaction IsNot Nothing Then
+							_cmdAuto.Transaction.Rollback()
+						End If
+					Case FILETYPE.OLEDB_XLS
+						If _TransactionXls IsNot Nothing Then
+							_TransactionXls.Rollback()
+						End If
+					Case FILETYPE.OLEDB_CSV
+						If _TransactionCsv IsNot Nothing Then
+							_TransactionCsv.Rollback()
+						End If
+				End Select
+			Catch ex2 As Exception
+
+			End Try
 			Return False
 		Finally
 			' Connections are closed on every exit, so further work needs a new auto transaction.
