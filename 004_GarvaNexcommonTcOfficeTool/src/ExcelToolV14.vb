@@ -322,7 +322,11 @@ Public Class ExcelToolV14
                 Dim xRange As Microsoft.Office.Interop.Excel.Range = _ExcelWorkSheet.Cells(rIdx, cIdx)
                 ' Value2 returns dates and currency as plain Doubles, and Nothing for an empty
                 ' cell.
-                Return xRange.Value2
+                Try
+                    Return xRange.Value2
+                Finally
+                    RangeClose(xRange)
+                End Try
             Else
                 Return Nothing
             End If
