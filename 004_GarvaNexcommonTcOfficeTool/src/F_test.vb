@@ -5,6 +5,10 @@ Partial Public Class F_test
 
     Private Sub btnLoad_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnLoad.Click
         Try
+            If _et Is Nothing = False Then
+                _et.Dispose()
+                _et = Nothing
+            End If
             _et = New ExcelToolV14(txtFile.Text.Trim(), "", False, "", "", True)
             Dim str As String = _et.GetCellValue(CLng(nudRow.Value), CLng(nudCol.Value), 1)
             ' Nothing leaves the label showing its previous value.
@@ -39,22 +43,26 @@ Partial Public Class F_test
         nudRow.Value = 0
         If _et Is Nothing = False Then
             _et.Dispose()
+            _et = Nothing
         End If
     End Sub
 
     Private Sub btnWrite_Click(sender As System.Object, e As System.EventArgs) Handles btnWrite.Click
         Try
             Dim ex As New ExcelToolV14(txtFile.Text.Trim, "", False, "", "", True)
-            ' A column of 0 writes to column A instead.
-            If nudCol.Value <> 0 Then
-                ex.SetCellValue(CLng(nudRow.Value), nudCol.Value, txtValue.Text, 1)
-            Else
-                ex.SetCellValue(CLng(nudRow.Value), "A", txtValue.Text, 1)
-            End If
-            ex.Dispose()
+            Try
+                ' A column of 0 writes to column A instead.
+                If nudCol.Value <> 0 Then
+                    ex.SetCellValue(CLng(nudRow.Value), nudCol.Value, txtValue.Text, 1)
+                Else
+                    ex.SetCellValue(CLng(nudRow.Value), "A", txtValue.Text, 1)
+                End If
+            Finally
+                ex.Dispose()
+            End Try
             MessageBox.Show("おわり")
         Catch ex As Exception
-
+            MessageBox.Show(ex.Message)
         End Try
 
     End Sub
