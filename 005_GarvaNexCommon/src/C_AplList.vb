@@ -55,9 +55,18 @@ Public Class C_AplList
         _wkRegKey = Registry.LocalMachine.OpenSubKey(_wkKeyName, False)
         ' Each subkey name is one uninstall entry.
         _strKeyNames = _wkRegKey.GetSubKeyNames()                                       'レジストリキー名一覧を取得
-        ' These are the value names stored on the Uninstall key itself, not values read from
-        ' inside its subkeys.
-        _strAplNames = _wkRegKey.GetValueNames()                                        'アプリケーション名一覧を取得
+        ' These are the DisplayName values read from inside each subkey, in the same order as
+        ' the subkey names.
+        ReDim _strAplNames(_strKeyNames.Length - 1)                                     'アプリケーション名一覧を取得
+        For i As Integer = 0 To _strKeyNames.Length - 1
+            _strAplNames(i) = ""
+            Dim wkSubKey As RegistryKey = _wkRegKey.OpenSubKey(_strKeyNames(i), False)
+            If wkSubKey IsNot Nothing Then
+                _strAplNames(i) = CStr(wkSubKey.GetValue("DisplayName", ""))
+                wkSubKey.Close()
+            End If
+        Next
+        _wkRegKey.Close()
     End Sub
 
     ''' <summary>
