@@ -29,6 +29,9 @@ Public Class C_ControlsUtil
                            ByVal uFlags As UInteger, _
                            ByRef sii As SHSTOCKICONINFO) As Integer
 
+    Private Declare Function DestroyIcon _
+        Lib "user32.dll" (ByVal hIcon As System.IntPtr) As Boolean
+
     Private Const MAX_PATH As Integer = 260
     Private Const SIID_SHIELD As UInteger = 77
     Private Const SHGSI_ICON As UInteger = &H100
@@ -67,7 +70,12 @@ Public Class C_ControlsUtil
             Marshal.ThrowExceptionForHR(res)
         End If
         'Icon取得
-        Return Icon.FromHandle(sii.hIcon)
+        Dim ico As Icon
+        Using tmp As Icon = Icon.FromHandle(sii.hIcon)
+            ico = CType(tmp.Clone(), Icon)
+        End Using
+        DestroyIcon(sii.hIcon)
+        Return ico
     End Function
 
     ''' <summary>
