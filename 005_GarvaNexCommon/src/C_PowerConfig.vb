@@ -56,14 +56,16 @@ Public Class C_PowerConfig
                     End If
                     lineNo += 1
                 Loop
-                ' Both half-width and full-width spaces are removed, so a scheme name that
-                ' contains spaces comes back with them joined.
-                Return line.Replace("名前", "").Replace(" ", "").Replace("　", "")
+                ' Only surrounding half-width and full-width spaces are trimmed, so a scheme
+                ' name that contains spaces keeps them.
+                Return line.Replace("名前", "").Trim()
             End If
 
             Return ""
         Catch ex As Exception
             Return ""
+        Finally
+            If proc IsNot Nothing Then proc.Dispose()
         End Try
     End Function
 
@@ -78,9 +80,12 @@ Public Class C_PowerConfig
             psi.UseShellExecute = False
             psi.CreateNoWindow = True
             psi.WindowStyle = ProcessWindowStyle.Hidden
-            ' The process is not awaited and all exceptions are swallowed. When this returns,
-            ' the new plan may not be active yet, and a failure is never reported.
+            ' The process is awaited but all exceptions are swallowed, so a failure is never
+            ' reported.
             proc = Process.Start(psi)
+            proc.StandardOutput.ReadToEnd()
+            proc.WaitForExit()
+            proc.Dispose()
         Catch ex As Exception
         End Try
     End Sub
@@ -150,6 +155,8 @@ Public Class C_PowerConfig
             ' If an exception occurs, the plans collected so far are returned without any
             ' error.
             Return list
+        Finally
+            If proc IsNot Nothing Then proc.Dispose()
         End Try
     End Function
 
@@ -220,7 +227,7 @@ Public Class C_PowerConfig
             Try
                 ' Only a path whose root exists goes on; otherwise the method returns without
                 ' exporting and without error.
-                If Not Directory.Exists(Path.GetPathRoot(file)) Then
+                If Not Directory.Exists(Path.GetPathRoot(Path.GetFullPath(file))) Then
                     Return
                 End If
                 Dim proc As Process
