@@ -85,8 +85,9 @@ Public Class C_GroupAnlyzerForCSV
 #End Region
 
     Public Function GetUpdateDate() As DateTime
+        Dim stm As StreamReader = Nothing
         Try
-            Dim stm As New StreamReader(_csv, System.Text.Encoding.GetEncoding("shift_jis"))
+            stm = New StreamReader(_csv, System.Text.Encoding.GetEncoding("shift_jis"))
 
             Dim index As Int32 = 1
             Dim line As String = ""
@@ -118,6 +119,7 @@ Public Class C_GroupAnlyzerForCSV
             ' Files with fewer lines than dloc give MinValue, as do parse or index failures.
             Return DateTime.MinValue
         Catch ex As Exception
+            If stm IsNot Nothing Then stm.Close()
             Return DateTime.MinValue
         End Try
     End Function
