@@ -18,13 +18,13 @@ Public Class PowerInfoTests
     End Function
 
     ' The tray's 需給モニタ対象の切替: the item is ticked, the company kept, its prefectures listed, and its live
-    ' usage shown with the colour and tray balloon of its band (<90, <95, ≤97, >97); above 97% today's
-    ' cancelled outages count again.
+    ' usage shown with the colour and tray balloon of its band (<90, <95, ≤97, >97), a last hour without its
+    ' figure passed over; above 97% today's cancelled outages count again.
     <Fact>
     Public Sub SwitchingTheMonitoredCompanyShowsItsUsageInItsBand()
         Using env As New ProgramEnv(), server As New PowerCsvServer()
             server.PointAt()
-            server.Serve(PowerCorpID.TOKYO, PowerCsvServer.Csv(PowerCorpID.TOKYO, 5000, 4650))
+            server.Serve(PowerCorpID.TOKYO, PowerCsvServer.Csv(PowerCorpID.TOKYO, 5000, 4650) & Today.ToString("M/d") & ",15:00")
             server.Serve(PowerCorpID.KANSAI, PowerCsvServer.Csv(PowerCorpID.KANSAI, 2500, 2400))
             server.Serve(PowerCorpID.HOKKAIDO, PowerCsvServer.Csv(PowerCorpID.HOKKAIDO, 550, 480, "18"))
             server.Serve(PowerCorpID.SHIKOKU, PowerCsvServer.Csv(PowerCorpID.SHIKOKU, 600, 590))

@@ -139,6 +139,7 @@ Public Class C_PowerInfo
     ''' </summary>
     Public Sub InitPowerCorpData(ByVal id As PowerCorpID)
         Dim stRead As StreamReader = Nothing
+        Dim response As System.Net.HttpWebResponse = Nothing
         ' Every failure here (network, missing row, short line, bad number) is swallowed. Fields
         ' already written before the failure stay, and the rest keep their values from the
         ' previous call.
@@ -232,7 +233,7 @@ Public Class C_PowerInfo
 
             End Select
 
-            Dim response As System.Net.HttpWebResponse = request.GetResponse()
+            response = request.GetResponse()
 
             ' Returns after the message box closes, leaving the stored entry unchanged.
             If response Is Nothing Then
@@ -435,7 +436,7 @@ Public Class C_PowerInfo
 
                 Dim aryV() As String = strArray(i).Split(",")
 
-                If aryV.Length < 2 Then
+                If aryV.Length < 3 Then
                     _PowerInfo(id).NowValue = 0
                 Else
                     _PowerInfo(id).NowValue = C_ValueConverter.Null2Int0(aryV(2))
@@ -449,7 +450,7 @@ Public Class C_PowerInfo
                         Exit For
                     End If
                     aryV = strArray(i - 1).Split(",")
-                    If aryV.Length < 2 Then
+                    If aryV.Length < 3 Then
                         _PowerInfo(id).OldValue = 0
                     Else
                         _PowerInfo(id).OldValue = C_ValueConverter.Null2Int0(aryV(2))
@@ -460,6 +461,9 @@ Public Class C_PowerInfo
 
             stRead.Close()
         Catch ex As Exception
+        Finally
+            If stRead IsNot Nothing Then stRead.Close()
+            If response IsNot Nothing Then response.Close()
         End Try
     End Sub
 
