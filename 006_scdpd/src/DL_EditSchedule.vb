@@ -90,58 +90,58 @@ Public Class DL_EditSchedule
                 System.Text.Encoding.GetEncoding("Shift_JIS")
 
             ' False overwrites the file rather than appending.
-            Dim sw As New System.IO.StreamWriter( _
+            Using sw As New System.IO.StreamWriter( _
                 filename, _
                 False, _
                 sjisEnc)
 
-            Dim columnCount As Integer = dt.Columns.Count
-            ' No comma follows the last field. With 6 columns, commas follow indexes 0 to 4 only.
-            Dim lastColumnIdx As Integer = columnCount - 1
+                Dim columnCount As Integer = dt.Columns.Count
+                ' No comma follows the last field. With 6 columns, commas follow indexes 0 to 4 only.
+                Dim lastColumnIdx As Integer = columnCount - 1
 
-            'ヘッダを書き込む
-            For i As Integer = 0 To columnCount - 1
-                ' Caption equals the column name unless it was set, so the header row keeps the
-                ' CSV's field names.
-                Dim columnHName As String = dt.Columns(i).Caption
-
-                'ダブルクォート付与
-                columnHName = """" & columnHName & """"
-
-                sw.Write(columnHName)
-                '最後のヘッダでなければ，カンマを書き込む
-                If lastColumnIdx > i Then
-                    sw.Write(","c)
-                End If
-            Next
-            '改行
-            sw.Write(vbCrLf)
-
-            'レコードを書き込む
-            For Each dr As DataRow In dt.Rows
+                'ヘッダを書き込む
                 For i As Integer = 0 To columnCount - 1
-                    Dim record As String
+                    ' Caption equals the column name unless it was set, so the header row keeps the
+                    ' CSV's field names.
+                    Dim columnHName As String = dt.Columns(i).Caption
 
-                    ' A DBNull field becomes an empty string, so it is written as "" or as
-                    ' nothing.
-                    record = dr(i).ToString()
+                    'ダブルクォート付与
+                    columnHName = """" & columnHName & """"
 
-                    Select Case i
-                        ' Columns 3 and 5 (GRP and DISC) are written without quotes.
-                        Case 0, 1, 2, 4
-                            record = """" & record & """"   '文字列は引用符をまいておく
-                    End Select
-
-                    sw.Write(record)
-                    '最後のレコードでなければ，カンマを書き込む
+                    sw.Write(columnHName)
+                    '最後のヘッダでなければ，カンマを書き込む
                     If lastColumnIdx > i Then
                         sw.Write(","c)
                     End If
                 Next
                 '改行
                 sw.Write(vbCrLf)
-            Next
-            sw.Close()
+
+                'レコードを書き込む
+                For Each dr As DataRow In dt.Rows
+                    For i As Integer = 0 To columnCount - 1
+                        Dim record As String
+
+                        ' A DBNull field becomes an empty string, so it is written as "" or as
+                        ' nothing.
+                        record = dr(i).ToString()
+
+                        Select Case i
+                            ' Columns 3 and 5 (GRP and DISC) are written without quotes.
+                            Case 0, 1, 2, 4
+                                record = """" & record & """"   '文字列は引用符をまいておく
+                        End Select
+
+                        sw.Write(record)
+                        '最後のレコードでなければ，カンマを書き込む
+                        If lastColumnIdx > i Then
+                            sw.Write(","c)
+                        End If
+                    Next
+                    '改行
+                    sw.Write(vbCrLf)
+                Next
+            End Using
             Return True
         Catch ex As Exception
             Return False
@@ -177,10 +177,14 @@ Public Class DL_EditSchedule
                     Case Keys.V
                         If copyStartIndex >= 0 And copyEndIndex >= 0 Then
                             Dim BaseIndex As Integer = dgvList.CurrentRow.Index
+                            Dim srcRows As New List(Of DataRow)
+                            For k As Integer = copyStartIndex To copyEndIndex
+                                srcRows.Add(scd_dt.Rows(k))
+                            Next
                             For i As Integer = copyStartIndex To copyEndIndex
                                 Dim row As DataRow = scd_dt.NewRow
                                 For j As Integer = 0 To scd_dt.Columns.Count - 1
-                                    row.Item(j) = scd_dt.Rows(i).Item(j)
+                                    row.Item(j) = srcRows(i - copyStartIndex).Item(j)
                                 Next
                                 ' Each copy goes in just below the previous one, so the block
                                 ' keeps its order. Example: copying rows 2 to 3 with the current
