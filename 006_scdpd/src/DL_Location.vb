@@ -89,8 +89,7 @@ Public Class DL_Location
             dgvList.Columns(1).HeaderText = "URL"
             ' With the 429-pixel grid width, this is 429 - 20 - 40 - 100 - 90 = 179.
             dgvList.Columns(1).Width = dgvList.Width - 20 - 40 - 100 - 90
-            cellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
-            dgvList.Columns(1).DefaultCellStyle = cellStyle
+            dgvList.Columns(1).DefaultCellStyle = New DataGridViewCellStyle() With {.Alignment = DataGridViewContentAlignment.MiddleRight}
             dgvList.Columns(2).HeaderText = "最終更新日"
             dgvList.Columns(2).Width = 100
             cellStyle.Alignment = DataGridViewContentAlignment.MiddleCenter
