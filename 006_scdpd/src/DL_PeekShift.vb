@@ -8,6 +8,7 @@ Public Class DL_PeekShift
         lobj.lblMessage.Text = "保存しました"
         ' Shown modally, so this dialog only closes after the confirmation is dismissed.
         lobj.ShowDialog(Me)
+        lobj.Dispose()
 
         Me.DialogResult = System.Windows.Forms.DialogResult.OK
         Me.Close()
