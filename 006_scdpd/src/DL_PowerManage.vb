@@ -62,7 +62,8 @@ Public Class DL_PowerManage
             DialogResult = System.Windows.Forms.DialogResult.OK
             Me.Close()
         Catch ex As Exception
-
+            My.Settings.Reload()
+            MessageBox.Show(ex.Message, "処理確認", MessageBoxButtons.OK, MessageBoxIcon.Error, MessageBoxDefaultButton.Button1)
         End Try
     End Sub
 
@@ -176,7 +177,7 @@ Public Class DL_PowerManage
                 End If
             End If
             msg = "このプランをPCから削除しますか？" & Environment.NewLine & _
-                  "【" & ecmbDefaultScheme.SelectedText & "】"
+                  "【" & ecmbDefaultScheme.Text & "】"
             If MessageBox.Show(msg, "処理確認", MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button1) = Windows.Forms.DialogResult.No Then
                 Exit Sub
             End If
