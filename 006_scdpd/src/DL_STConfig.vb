@@ -82,6 +82,8 @@ Public Class DL_STConfig
         Catch ex As Exception
             MessageBox.Show("システムエラー" & vbCrLf & ex.Message, "処理確認", MessageBoxButtons.OK, _
                              MessageBoxIcon.Error, MessageBoxDefaultButton.Button1)
+        Finally
+            message.Dispose()
         End Try
     End Sub
     ''' <summary>
