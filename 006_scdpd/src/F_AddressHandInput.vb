@@ -277,13 +277,13 @@ Public Class F_AddressHandInput
         Try
             Me.Cursor = Cursors.WaitCursor
             Dim sel As String = ""
-            sel = "SELECT * FROM M_ADDRESS WHERE MA_NAME LIKE '" & Replace(ken, "'", "''") & "' AND MA_CITY LIKE '" & Replace(city, "'", "''") & "' AND " & _
-                  "MA_COM LIKE '" & Replace(com, "'", "''") & "' AND MA_GRP LIKE '" & Replace(grp, "'", "''") & "'"
+            sel = "SELECT * FROM M_ADDRESS WHERE MA_NAME = '" & Replace(ken, "'", "''") & "' AND MA_CITY = '" & Replace(city, "'", "''") & "' AND " & _
+                  "MA_COM = '" & Replace(com, "'", "''") & "' AND MA_GRP = '" & Replace(grp, "'", "''") & "'"
             If strt <> "" Then
-                sel &= " AND MA_STRT LIKE '" & Replace(strt, "'", "''") & "'"
+                sel &= " AND MA_STRT = '" & Replace(strt, "'", "''") & "'"
             End If
             If subg <> "" Then
-                sel &= " AND MA_SUBG LIKE '" & Replace(subg, "'", "''") & "'"
+                sel &= " AND MA_SUBG = '" & Replace(subg, "'", "''") & "'"
             End If
 
             dba = New GarvaNex.Common.TcDbClassLite
