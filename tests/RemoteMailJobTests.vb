@@ -169,17 +169,18 @@ Public Class RemoteMailJobTests
         End Using
     End Sub
 
-    ' The mail log (the settings dialog's ログ管理画面を開く): a row clicked shows its header; 削除 of the selected rows
-    ' removes them from T_MAILLOG.
+    ' The mail log (the settings dialog's ログ管理画面を開く) opens on the first row's header; a row clicked shows its
+    ' header; 削除 of the selected rows removes them from T_MAILLOG.
     <Fact>
     Public Sub TheMailLogShowsTheHeaderAndDeletesTheSelectedRows()
         Using env As New ProgramEnv()
             DbManagementTests.Sql(env, "INSERT INTO T_MAILLOG VALUES (0, 'a@example.com', 'KT_POFF', 'Received a', '2024-05-01 12:00:00')," &
                                        "(1, 'b@example.com', 'KT_POFF', 'Received b', '2024-05-01 12:01:00')")
-            Dim said As New List(Of String), shown As String = Nothing
+            Dim said As New List(Of String), opened As String = Nothing, shown As String = Nothing
             ProgramEnv.Run(Answer(said,
                 Sub(dialog)
                     Dim log As scdpd.F_MailLog = CType(dialog, scdpd.F_MailLog)
+                    opened = log.txtHeaders.Text
                     log.dgvList.ClearSelection()
                     log.dgvList.Rows(1).Selected = True
                     GetType(Control).GetMethod("OnClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(log.dgvList, {EventArgs.Empty})
@@ -194,7 +195,7 @@ Public Class RemoteMailJobTests
                         edit.Button1.PerformClick()
                     End Using
                 End Sub)
-            Assert.Equal("Received b", shown)
+            Assert.Equal(("Received a", "Received b"), (opened, shown))
             Assert.Equal({"ログを削除します。(戻せません)" & vbCrLf & "よろしいですか？", "削除しました"}, said)
             Assert.Equal({"0|a@example.com"}, DbManagementTests.Sql(env, "SELECT TM_ID, TM_FROM FROM T_MAILLOG"))
         End Using

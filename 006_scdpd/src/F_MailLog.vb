@@ -30,7 +30,7 @@ Public Class F_MailLog
 
             If _ds.Tables(0).Rows.Count > 0 Then
                 dgvList.Rows.GetFirstRow(DataGridViewElementStates.Displayed)
-                C_StringConverter.Null2Space(_ds.Tables(0).Rows(0)("TM_HEADER"))
+                txtHeaders.Text = C_StringConverter.Null2Space(_ds.Tables(0).Rows(0)("TM_HEADER"))
             End If
             rdoSelectDel.Checked = True
         Catch ex As Exception
