@@ -121,6 +121,7 @@ Public Class F_PowerVisual
             My.Settings.PowerVisualLocation_X = Me.Location.X
             My.Settings.PowerVisualLocation_Y = Me.Location.Y
             My.Settings.Save()
+            bwtHour.CancelAsync()
         Catch ex As Exception
 
         End Try
@@ -167,10 +168,10 @@ Public Class F_PowerVisual
             Else
                 _MapWindowMode = MapWindowSize.Normal
             End If
+            Me.nudInterval.Value = My.Settings.PowerVisual_Interval
             ' If this is true, CheckedChanged fires and runs one more refresh and starts the
             ' timer.
             Me.cbxAutoRef.Checked = My.Settings.PowerVisual_IsAuto
-            Me.nudInterval.Value = My.Settings.PowerVisual_Interval
             btnZoom_Click(sender, e)
             ' Set after the zoom, because CheckedChanged hides the info panel only when the mode
             ' is already Normal.
@@ -792,13 +793,12 @@ Public Class F_PowerVisual
 #End Region
 
     ''' <summary>
-    ''' Remaps each region's key color in _Img to its current usage color and draws the result over
-    ''' the bitmap that picMap shows.
+    ''' Remaps each region's key color in the original map resource to its current usage color and
+    ''' draws the result over the bitmap that picMap shows.
     ''' </summary>
     Private Sub ChangeMapColor()
         Try
             Me.picMap.Image = _Img
-            _g = Graphics.FromImage(Me.picMap.Image)
 
             '//カラーマップを作成 
             _cms(0).NewColor = _pi.GetNowPercentColor(C_PowerInfo.PowerCorpID.TOKYO)
@@ -814,15 +814,20 @@ Public Class F_PowerVisual
             'Ver5.0.0中国を追加
             _cms(8).NewColor = _pi.GetNowPercentColor(C_PowerInfo.PowerCorpID.CHUGOKU)
 
-            Dim ia As New System.Drawing.Imaging.ImageAttributes
-            ' All nine entries must have both colors set; the indexes pair with the OldColor
-            ' values set in Load.
-            ia.SetRemapTable(_cms)
-            'カラーマップを使用して描画する
-            _g.DrawImage(_Img, _
-                New Rectangle(0, 0, _Img.Width, _Img.Height), _
-                0, 0, _Img.Width, _Img.Height, GraphicsUnit.Pixel, ia)
-            _g.Dispose()
+            Using src As Bitmap = My.Resources._20120322_144167415, ia As New System.Drawing.Imaging.ImageAttributes
+                _g = Graphics.FromImage(Me.picMap.Image)
+                Try
+                    ' All nine entries must have both colors set; the indexes pair with the OldColor
+                    ' values set in Load.
+                    ia.SetRemapTable(_cms)
+                    'カラーマップを使用して描画する
+                    _g.DrawImage(src, _
+                        New Rectangle(0, 0, _Img.Width, _Img.Height), _
+                        0, 0, _Img.Width, _Img.Height, GraphicsUnit.Pixel, ia)
+                Finally
+                    _g.Dispose()
+                End Try
+            End Using
         Catch ex As Exception
 
         End Try
