@@ -51,8 +51,8 @@ Public Partial Class F_scheduler
             ''デフォルトの設定
             BuildList()
             ' This loads the whole table, with no company or date filter. It stays in the grid
-            ' until a selection change reruns lbxGrp_SelectedIndexChanged. Setting an index the
-            ' list already has does not raise SelectedIndexChanged.
+            ' until lbxGrp_SelectedIndexChanged is rerun after the company is set below. Setting
+            ' an index the list already has does not raise SelectedIndexChanged.
             GetSchedule()
             '電力会社をデフォルトの物に設定
             Select Case IDConvertMy2Class(My.Settings.でんき予報対象電力会社ID)
@@ -78,6 +78,7 @@ Public Partial Class F_scheduler
                     lbxKanku.SelectedIndex = 0
                     lbxInsKanku.SelectedIndex = 0
             End Select
+            lbxGrp_SelectedIndexChanged(sender, e)
             IsCntrolPress = False
 
         Catch ex As Exception
@@ -1222,8 +1223,6 @@ Public Partial Class F_scheduler
 
             Dim TimeTable As ArrayList
             TimeTable = New ArrayList
-            ' When the company has no slots, the DataSource is not replaced, so lbxInsTime keeps
-            ' the slots of the company shown before.
             If Not ds Is Nothing Then
                 If ds.Tables(0).Rows.Count > 0 Then
                     Dim dt As New DS_Group.ScheduleDataTable
@@ -1238,6 +1237,9 @@ Public Partial Class F_scheduler
                     lbxInsTime.DataSource = Me.ScheduleTimeBindingSource.DataSource
                     lbxInsTime.DisplayMember = "time"
                     lbxInsTime.ValueMember = "id"
+                Else
+                    ' When the company has no slots, lbxInsTime is left empty.
+                    lbxInsTime.DataSource = Nothing
                 End If
 
             End If
