@@ -461,6 +461,7 @@ Partial Public Class Form1
                         Dim _afm As F_AutoCloseMessage  '自動消滅メッセージ
                         _afm = New F_AutoCloseMessage
                         _afm.lblMessage.Text = "保存しました"
+                        _afm.Show(Me)
 
                         '20150818
                         If My.Settings.電源で動作中でもバッテリチェックする Then
