@@ -89,7 +89,7 @@ Public Class AreaJobTests
     End Sub
 
     ' Prefecture, city, town and street lists filled from M_kentab and M_ADDRESS: each choice fills the
-    ' next list and shows the group and sub-group.
+    ' next list and shows the group and sub-group, also for an imported city whose name holds a space.
     <Fact>
     Public Sub TheListsLeadToTheGroupOfAHandRegisteredAddress()
         Using New ProgramEnv()
@@ -105,13 +105,20 @@ Public Class AreaJobTests
                     Choose(main.ecmbCom, "丸の内 B")
                     Choose(main.ecmbStreet, "二丁目 B")
                     Assert.Equal("選択した地域は 2－B です", main.lblGrpNoInfo.Text)
+
+                    Assert.Equal(1, Connect("").UpdateData("INSERT INTO M_ADDRESS VALUES (9, '東京都', '西多摩郡 瑞穂町', '箱根ケ崎', '3', 'C', '一丁目')"))
+                    Choose(main.ecmbKen, "東京都")
+                    Choose(main.ecmbCity, "西多摩郡 瑞穂町 3")
+                    Choose(main.ecmbCom, "箱根ケ崎 C")
+                    Assert.Equal({"一丁目 C"}, Items(main.ecmbStreet))
                     ProgramEnv.Quit(main)
                 End Sub)
         End Using
     End Sub
 
     ' Several hits fill the list (the first is taken at once) and picking one selects it; after クリア a
-    ' one-word search with one hit selects the lists, hides the list and keeps the typed word.
+    ' one-word search with one hit selects the lists, hides the list and keeps the typed word; a city and a
+    ' group number find that group's address.
     <Fact>
     Public Sub TypedSearchListsSeveralHitsAndSelectsASingleOne()
         Using New ProgramEnv()
@@ -137,6 +144,10 @@ Public Class AreaJobTests
                     Assert.Equal(("大手町", False), (main.txtSrchWord.Text, main.lbxList.Visible))
                     Assert.Equal(("千代田区 1", "大手町 C"), (main.ecmbCity.SelectedText, main.ecmbCom.SelectedText))
                     Assert.Equal("選択した地域は 1－C です", main.lblGrpNoInfo.Text)
+
+                    main.txtSrchWord.Text = "千代田区 2"
+                    main.btnSrch.PerformClick()
+                    Assert.Equal(("千代田区 2", "丸の内 B"), (main.ecmbCity.SelectedText, main.ecmbCom.SelectedText))
                     ProgramEnv.Quit(main)
                 End Sub)
         End Using

@@ -40,12 +40,12 @@ Partial Public Class Form1
 
             '市区町村
             Dim maCityFill As String = ""
-            ' Splitting on single spaces turns a doubled space into an empty part, so "X  Y" gives
-            ' X, "", Y and the filter becomes 'X%Y'. Text with one or two parts filters on the
-            ' first part only, so "X 01" filters on 'X'.
+            ' The last part is the group. With more parts, the filter joins the first part and the
+            ' one before the group, so "X Y 01" and "X  Y 01" (an empty part between) give 'X%Y'.
+            ' Text with one or two parts filters on the first part only, so "X 01" filters on 'X'.
             If (ecmbCity.SelectedText.Split(" ".ToCharArray()).Length > 2) Then
                 maCityFill = "MA_CITY LIKE '" & EscapeSqlLiteral(ecmbCity.SelectedText.Split(" ".ToCharArray())(0)) _
-                           & "%" & EscapeSqlLiteral(ecmbCity.SelectedText.Split(" ".ToCharArray())(2)) & "'"
+                           & "%" & EscapeSqlLiteral(ecmbCity.SelectedText.Split(" ".ToCharArray())(ecmbCity.SelectedText.Split(" ".ToCharArray()).Length - 2)) & "'"
             Else
                 maCityFill = "MA_CITY LIKE '" & EscapeSqlLiteral(ecmbCity.SelectedText.Split(" ".ToCharArray())(0)) & "'"
             End If
@@ -240,7 +240,7 @@ Partial Public Class Form1
 
                 ' With two or three words, a numeric last word, or one starting with A–Z, becomes
                 ' the group, and the query takes word 0 as city and word 1 as town. With two
-                ' words, the last word serves as both town and group: "X 3" gives city X, town 3,
+                ' words, the last word is only the group and any town matches: "X 3" gives city X,
                 ' group 3. Otherwise all words are joined into one town pattern: "X Y Z" gives
                 ' '%X%Y%Z%'.
                 Dim chc As String
@@ -344,7 +344,7 @@ Partial Public Class Form1
                 sqlSentence = "SELECT MA_CITY,MA_COM,MA_STRT, MA_GRP,MA_SUBG FROM M_ADDRESS" _
                       & " WHERE MA_NAME LIKE '" & EscapeSqlLiteral(kenTabeName) _
                       & "' AND MA_CITY LIKE '" & EscapeSqlLiteral(strWord(0)) _
-                      & "' AND MA_COM LIKE '" & EscapeSqlLiteral(strWord(1)) _
+                      & "' AND MA_COM LIKE '" & EscapeSqlLiteral(If(strWord.Length > 2, strWord(1), "%")) _
                       & "' AND MA_GRP LIKE '" & EscapeSqlLiteral(maGrp) _
                       & "'"
             ElseIf (maStrt = "") Then

@@ -576,10 +576,10 @@ Partial Public Class Form1
             _dbcl.NewConnection("", "", TcDbClassLite.FILETYPE.SQLCE)
             _city = ""
             ' The city display is "MA_CITY MA_GRP". When it splits into more than two tokens, the
-            ' city is matched by the first token as a prefix and the third token as a suffix.
-            ' Otherwise the first token must match the whole MA_CITY.
+            ' city is matched by the first token as a prefix and the token before the group as a
+            ' suffix. Otherwise the first token must match the whole MA_CITY.
             If ecmbCity.SelectedText.Split(" ").Length > 2 Then
-                _city = "MA_CITY LIKE '" & ecmbCity.SelectedText.Split(" ")(0).Replace("'", "''") & "%' AND MA_CITY LIKE '%" & ecmbCity.SelectedText.Split(" ")(2).Replace("'", "''") & "'"
+                _city = "MA_CITY LIKE '" & ecmbCity.SelectedText.Split(" ")(0).Replace("'", "''") & "%' AND MA_CITY LIKE '%" & ecmbCity.SelectedText.Split(" ")(ecmbCity.SelectedText.Split(" ").Length - 2).Replace("'", "''") & "'"
             Else
                 _city = "MA_CITY LIKE '" & ecmbCity.SelectedText.Split(" ")(0).Replace("'", "''") & "'"
             End If
