@@ -117,7 +117,8 @@ Partial Public Class Form1
                 StartPeekTimePlan()
             End If
         Catch ex As Exception
-
+            M_Comon.KTWriteLog(_Log, "電源プラン切替失敗:" & ex.Message)
+            MessageBox.Show("電源プランの切替に失敗しました" & vbCrLf & ex.Message, "システムエラー", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
 
     End Sub
