@@ -50,6 +50,7 @@ Partial Public Class Form1
                         Else
                             IsKanku = CStr(rd.Item("TS_KANKU"))
                             ret_str = ret_str.TrimEnd(" "c) & "] " & IsKanku & "["
+                            grp = ""
                         End If
                     End If
                     ' The first subgroup of a group is written as "grp-subg". Later subgroups of
