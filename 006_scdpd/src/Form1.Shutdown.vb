@@ -244,7 +244,7 @@ Partial Public Class Form1
     End Sub
 
     Private Sub Shutdown(Optional ByVal cause As POFF_CAUSE = POFF_CAUSE.NORMAL)
-        ' Failures are swallowed, so the caller gets no sign that the machine stayed on.
+        ' Failures are logged and shown in the status bar, so the user knows the machine stayed on.
         Try
             Dim PW As Windows.Forms.PowerStatus = SystemInformation.PowerStatus
             Dim TL As New TCL
@@ -281,10 +281,14 @@ Partial Public Class Form1
                 TL.WriteLog(My.Application.Info.ProductName, 0, 0, wkstr, Nothing)
                 Call ComSubVoice(wkstr, True)
                 '重要
-                System.Windows.Forms.Application.SetSuspendState(SSUS, True, False)
+                If Not System.Windows.Forms.Application.SetSuspendState(SSUS, True, False) Then Throw New Win32Exception()
             End If
         Catch ex As Exception
-
+            Call KTWriteLog(_Log, "シャットダウン失敗:" + ex.Message)
+            tspLblMessage.ForeColor = Color.Red
+            tspLblMessage.Text = "電源オフに失敗しました。手動で電源オフを実施してください。"
+            tspLblMessage.Visible = True
+            tspLblCountDown.Visible = False
         End Try
     End Sub
 
@@ -403,7 +407,7 @@ Partial Public Class Form1
                     Dim wstr3 As String = C_PowerConfig.GetNowGUID()
                     'すでにピークタイム用プランに切り替わっている場合
                     If wstr3 = My.Settings.電源プランGUID And My.Settings.デフォルト電源プランGUID <> My.Settings.電源プランGUID And My.Settings.電源プランGUID <> "" Then
-                        If CDbl(_pi.GetMaxTimeZoneStartTime(IDConvertMy2Class(My.Settings.でんき予報対象電力会社ID))) >= Now.Hour And Now.Hour < CDbl(_pi.GetMaxTimeZoneEndTime(IDConvertMy2Class(My.Settings.でんき予報対象電力会社ID))) Then
+                        If Now.Hour >= CDbl(_pi.GetMaxTimeZoneStartTime(IDConvertMy2Class(My.Settings.でんき予報対象電力会社ID))) And Now.Hour < CDbl(_pi.GetMaxTimeZoneEndTime(IDConvertMy2Class(My.Settings.でんき予報対象電力会社ID))) Then
                             'でんき予報の表示中ならば切り戻さない
                         Else
                             ChangePowerPlan(My.Settings.デフォルト電源プランGUID, "需給率回復。電源プランをデフォルト用に切り替えました。")
