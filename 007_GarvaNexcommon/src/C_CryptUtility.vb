@@ -64,6 +64,7 @@ Public Class C_CryptUtility
 
     Public Shared Function GetRGBLengthNoSaport(key As String, cryptType As CRYPT_TYPE) As Integer
         Dim derivBytes As Byte() = System.Text.Encoding.UTF8.GetBytes(key)
+        If derivBytes.Length < 8 Then ReDim Preserve derivBytes(7)
         Dim derive As New Rfc2898DeriveBytes(key, derivBytes, 1000)
         Select Case cryptType
             Case CRYPT_TYPE.DES
