@@ -176,23 +176,24 @@ Public Class C_EncDec
         Try
             Dim deriveKey = Encoding.UTF8.GetBytes(DEFKEY)
 
-            Dim frmb As New D_EncryptBinary
-            frmb.EDMODE = mode
-            frmb.SRCBYTE = srcBytes
-            frmb.DERIVE_BYTES = New Rfc2898DeriveBytes(password, deriveKey, 1000)
-            frmb.BYTEKEY = Encoding.UTF8.GetBytes(password)
+            Using frmb As New D_EncryptBinary
+                frmb.EDMODE = mode
+                frmb.SRCBYTE = srcBytes
+                frmb.DERIVE_BYTES = New Rfc2898DeriveBytes(password, deriveKey, 1000)
+                frmb.BYTEKEY = Encoding.UTF8.GetBytes(password)
 
-            frmb.StartPosition = FormStartPosition.CenterScreen
-            frmb.lblMessage.Text = "暗号化中"
-            frmb.TopMost = True
-            frmb.ShowDialog()
-            If frmb.DialogResult <> DialogResult.OK Then
-                If frmb.DialogResult = DialogResult.Cancel Then
-                    Throw New Exception("キャンセル")
+                frmb.StartPosition = FormStartPosition.CenterScreen
+                frmb.lblMessage.Text = "暗号化中"
+                frmb.TopMost = True
+                frmb.ShowDialog()
+                If frmb.DialogResult <> DialogResult.OK Then
+                    If frmb.DialogResult = DialogResult.Cancel Then
+                        Throw New Exception("キャンセル")
+                    End If
+                    Throw New Exception("暗号化障害")
                 End If
-                Throw New Exception("暗号化障害")
-            End If
-            Return frmb.ENCBYTE
+                Return frmb.ENCBYTE
+            End Using
         Catch ex As Exception
             Throw ex
         End Try
@@ -212,23 +213,24 @@ Public Class C_EncDec
         Try
 
             Dim deriveKey = Encoding.UTF8.GetBytes(DEFKEY)
-            Dim frmb As New D_DecryptBinary
-            frmb.EDMODE = mode
-            frmb.BYTEKEY = Encoding.UTF8.GetBytes(key)
-            frmb.DERIVE_BYTES = New Rfc2898DeriveBytes(key, deriveKey, 1000)
-            frmb.SRCMEMSTREAM = New System.IO.MemoryStream(inBytes)
+            Using frmb As New D_DecryptBinary
+                frmb.EDMODE = mode
+                frmb.BYTEKEY = Encoding.UTF8.GetBytes(key)
+                frmb.DERIVE_BYTES = New Rfc2898DeriveBytes(key, deriveKey, 1000)
+                frmb.SRCMEMSTREAM = New System.IO.MemoryStream(inBytes)
 
-            frmb.StartPosition = FormStartPosition.CenterScreen
-            frmb.lblMessage.Text = "復号化中"
-            frmb.TopMost = True
-            frmb.ShowDialog()
-            If frmb.DialogResult <> DialogResult.OK Then
-                If frmb.DialogResult = DialogResult.Cancel Then
-                    Throw New Exception("キャンセル")
+                frmb.StartPosition = FormStartPosition.CenterScreen
+                frmb.lblMessage.Text = "復号化中"
+                frmb.TopMost = True
+                frmb.ShowDialog()
+                If frmb.DialogResult <> DialogResult.OK Then
+                    If frmb.DialogResult = DialogResult.Cancel Then
+                        Throw New Exception("キャンセル")
+                    End If
+                    Throw New Exception("復号化障害")
                 End If
-                Throw New Exception("復号化障害")
-            End If
-            Return frmb.DECBYTE
+                Return frmb.DECBYTE
+            End Using
 
         Catch ex As Exception
             Throw ex
