@@ -126,6 +126,7 @@ Public Class LibraryDialogTests
         Dim enc As New C_Encrypter()
         Assert.Equal(hex(MD5.Create()), enc.EncString("abc", C_Encrypter.EncModeType.MD5, "k"))
         Assert.Equal(hex(SHA1.Create()), enc.EncString("abc", C_Encrypter.EncModeType.SHA1, "k"))
+        Assert.NotEqual(enc.EncString("東京", C_Encrypter.EncModeType.MD5), enc.EncString("大阪", C_Encrypter.EncModeType.MD5))
         Assert.Equal(hex(New HMACMD5(key)), enc.EncString("abc", C_Encrypter.EncModeType.HMACMD5, "k"))
         Assert.Equal(hex(New HMACSHA1(key)), enc.EncString("abc", C_Encrypter.EncModeType.HMACSHA1, "k"))
         Assert.Equal(hex(New HMACSHA256(key)), enc.EncString("abc", C_Encrypter.EncModeType.HMACSHA256, "k"))

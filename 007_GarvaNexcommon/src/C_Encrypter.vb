@@ -35,8 +35,8 @@ Public Class C_Encrypter
         Dim encBytes As Byte() = Nothing
         Dim keypBytes As Byte() = Nothing
 
-        srcBytes = Encoding.ASCII.GetBytes(src)
-        keypBytes = Encoding.ASCII.GetBytes(key)
+        srcBytes = Encoding.UTF8.GetBytes(src)
+        keypBytes = Encoding.UTF8.GetBytes(key)
 
         Select Case mode
             Case EncModeType.MD5
