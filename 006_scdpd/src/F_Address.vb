@@ -133,7 +133,7 @@ Public Class F_Address
             End If
 
             Dim _dbc As GarvaNex.Common.TcDbClassLite
-            _dbc2.FileFullPath = "\Data\DB_KEIKAKUTEIDEN.sdf"
+            _dbc2.FileFullPath = DBFILEPATH
             _dbc2.Password = "YOUR_DB_PASSWORD"
             'トランザクションテーブルを指定しておく(トランザクション名として使う)
             _dbc2.NewConnection("", "M_ADDRESS", 1)
@@ -242,7 +242,7 @@ Public Class F_Address
 
             'DB接続
             _dbc.Password = "YOUR_DB_PASSWORD"
-            _dbc.FileFullPath = "\Data\DB_KEIKAKUTEIDEN.sdf"
+            _dbc.FileFullPath = DBFILEPATH
             _dbc.NewConnection("", "M_ADDRESS", 1)
 
             'データ取得
@@ -302,7 +302,7 @@ Public Class F_Address
         Try
             Me._dsURL = New DataSet
             Dim _dbc As New GarvaNex.Common.TcDbClassLite
-            _dbc.FileFullPath = "\Data\DB_KEIKAKUTEIDEN.sdf"
+            _dbc.FileFullPath = DBFILEPATH
             _dbc.Password = "YOUR_DB_PASSWORD"
             'トランザクションテーブルを指定しておく(トランザクション名として使う)
             _dbc.NewConnection("", "M_LOCATION", 1)
@@ -348,7 +348,7 @@ Public Class F_Address
             Dim _dbc As New GarvaNex.Common.TcDbClassLite
             Dim strFile As String = IO.Path.GetFileNameWithoutExtension(Me.txtFile.Text.Trim)
 
-            _dbc.FileFullPath = "\Data\DB_KEIKAKUTEIDEN.sdf"
+            _dbc.FileFullPath = DBFILEPATH
             _dbc.Password = "YOUR_DB_PASSWORD"
             _dbc.NewConnection("", "", 1)
             'シート名取得
@@ -374,7 +374,7 @@ Public Class F_Address
             Dim _dbc As New GarvaNex.Common.TcDbClassLite
             Dim strFile As String = IO.Path.GetFileNameWithoutExtension(Me.txtFile.Text.Trim)
 
-            _dbc.FileFullPath = "\Data\DB_KEIKAKUTEIDEN.sdf"
+            _dbc.FileFullPath = DBFILEPATH
             _dbc.Password = "YOUR_DB_PASSWORD"
             _dbc.NewConnection("", "", 1)
             'シート名取得
@@ -468,7 +468,7 @@ Public Class F_Address
             Me._dsURL = New DataSet
             Dim _dbc As New GarvaNex.Common.TcDbClassLite
             Dim updateRow As S_UpdateList
-            _dbc.FileFullPath = "\Data\DB_KEIKAKUTEIDEN.sdf"
+            _dbc.FileFullPath = DBFILEPATH
             _dbc.Password = "YOUR_DB_PASSWORD"
             'トランザクションテーブルを指定しておく(トランザクション名として使う)
             _dbc.NewConnection("", "M_LOCATION", 1)
@@ -504,7 +504,7 @@ Public Class F_Address
             Dim _ds As DataSet
             _ds = New DataSet
             _dbc = New GarvaNex.Common.TcDbClassLite
-            _dbc.FileFullPath = "\Data\DB_KEIKAKUTEIDEN.sdf"
+            _dbc.FileFullPath = DBFILEPATH
             _dbc.Password = "YOUR_DB_PASSWORD"
             'トランザクションテーブルを指定しておく(トランザクション名として使う)
             _dbc.NewConnection("", "M_kentab", 1)

@@ -73,7 +73,7 @@ Public Class F_AddressHandInput
                 Me.Cursor = Cursors.WaitCursor
                 Dim sql As String = "INSERT INTO M_ADDRESS VALUES("
                 Dim dba As New GarvaNex.Common.TcDbClassLite
-                dba.FileFullPath = "\Data\DB_KEIKAKUTEIDEN.sdf"
+                dba.FileFullPath = DBFILEPATH
                 dba.Password = "<db-password>"
                 dba.NewConnection("", "M_ADDRESS", GarvaNex.Common.TcDbClassLite.FILETYPE.FILE_MOBILE)
                 ' An empty ID is taken to mean no new ID can be issued.
@@ -166,7 +166,7 @@ Public Class F_AddressHandInput
                 Dim sql As String = "DELETE FROM M_ADDRESS " & _
                                     "WHERE MA_ID = " & rtn
                 Dim dba As New GarvaNex.Common.TcDbClassLite
-                dba.FileFullPath = "\Data\DB_KEIKAKUTEIDEN.sdf"
+                dba.FileFullPath = DBFILEPATH
                 dba.Password = "<db-password>"
                 dba.NewConnection("", "M_ADDRESS", GarvaNex.Common.TcDbClassLite.FILETYPE.FILE_MOBILE)
                 If dba.UpdateData(sql, GarvaNex.Common.TcDbClassLite.FILETYPE.FILE_MOBILE) > 0 Then
@@ -287,7 +287,7 @@ Public Class F_AddressHandInput
             End If
 
             dba = New GarvaNex.Common.TcDbClassLite
-            dba.FileFullPath = "\Data\DB_KEIKAKUTEIDEN.sdf"
+            dba.FileFullPath = DBFILEPATH
             dba.Password = "<db-password>"
             dba.NewConnection("", "M_ADDRESS", GarvaNex.Common.TcDbClassLite.FILETYPE.FILE_MOBILE)
             ds = dba.SelectData(sel, GarvaNex.Common.TcDbClassLite.FILETYPE.FILE_MOBILE, GarvaNex.Common.TcDbClassLite.TRN_TYPE.MAIN)

@@ -38,7 +38,7 @@ Public Class F_Kentab
             '接続情報の初期化
             _conl = New TcDbClassLite
             _conl.Password = "YOUR_DB_PASSWORD"
-            _conl.FileFullPath = "\Data\DB_KEIKAKUTEIDEN.sdf"
+            _conl.FileFullPath = DBFILEPATH
             _conl.NewConnection("", "M_kentab", TcDbClassLite.FILETYPE.GENERAL)
 
             '全データ取得

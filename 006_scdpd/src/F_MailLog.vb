@@ -7,7 +7,7 @@ Public Class F_MailLog
         Try
             _dbc = New TcDbClassLite
             _dbc.Password = "YOUR_DB_PASSWORD"
-            _dbc.FileFullPath = "\Data\DB_KEIKAKUTEIDEN.sdf"
+            _dbc.FileFullPath = DBFILEPATH
             _dbc.NewConnection("", "T_MAILLOG", TcDbClassLite.FILETYPE.SDF_TABLE)
 
             _ds = New DataSet()

@@ -44,7 +44,7 @@ Public Partial Class F_scheduler
         Try
             _dbc = New GarvaNex.Common.TcDbClassLite
             _dbc.Password = "YOUR_DB_PASSWORD"
-            _dbc.FileFullPath = "\Data\DB_KEIKAKUTEIDEN.sdf"
+            _dbc.FileFullPath = DBFILEPATH
             ' The connection must exist before BuildList runs. The SelectedIndexChanged handlers
             ' it triggers already query T_SCHEDULE through _dbc.
             _dbc.NewConnection("", "T_SCHEDULE", GarvaNex.Common.TcDbClassLite.FILETYPE.SDF)
@@ -505,7 +505,7 @@ Public Partial Class F_scheduler
                 ' A separate local connection is used here. The field _dbc and _dsSchedule are
                 ' left alone until GetSchedule reloads the table.
                 Dim _dbc As New GarvaNex.Common.TcDbClassLite
-                _dbc.FileFullPath = "\Data\DB_KEIKAKUTEIDEN.sdf"
+                _dbc.FileFullPath = DBFILEPATH
                 _dbc.Password = "YOUR_DB_PASSWORD"
                 _dbc.NewConnection("", "T_Schedule", GarvaNex.Common.TcDbClassLite.FILETYPE.SDF)
                 Dim s As String = "DELETE FROM T_Schedule"
@@ -536,7 +536,7 @@ Public Partial Class F_scheduler
                 ' counts as past.
                 Dim d As String = Now.ToString("MMdd")
                 Dim _dbc As New GarvaNex.Common.TcDbClassLite
-                _dbc.FileFullPath = "\Data\DB_KEIKAKUTEIDEN.sdf"
+                _dbc.FileFullPath = DBFILEPATH
                 _dbc.Password = "YOUR_DB_PASSWORD"
                 _dbc.NewConnection("", "T_Schedule", GarvaNex.Common.TcDbClassLite.FILETYPE.SDF)
                 Dim s As String = "DELETE FROM T_Schedule WHERE TS_SCDAY < '" + d + "'"
@@ -1199,7 +1199,7 @@ Public Partial Class F_scheduler
         Try
             ''TIMETABLE
             Dim _dbc1 = New GarvaNex.Common.TcDbClassLite
-            _dbc1.FileFullPath = "\Data\DB_KEIKAKUTEIDEN.sdf"
+            _dbc1.FileFullPath = DBFILEPATH
             _dbc1.Password = "YOUR_DB_PASSWORD"
             _dbc1.NewConnection("", "M_scmaster", GarvaNex.Common.TcDbClassLite.FILETYPE.SDF)
             ' The slot text is built from four-character start and end values, so "0930" and

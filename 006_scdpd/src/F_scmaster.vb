@@ -31,7 +31,7 @@ Public Class F_scmaster
         Try
             _con = New TcDbClassLite
             _con.Password = "<DB_PASSWORD>"
-            _con.FileFullPath = "\Data\DB_KEIKAKUTEIDEN.sdf"
+            _con.FileFullPath = DBFILEPATH
             _con.NewConnection("", "M_SCMASTER", TcDbClassLite.FILETYPE.SQLCE)
 
             'データテーブル用のＤＳを取得する

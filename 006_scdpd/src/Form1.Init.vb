@@ -343,7 +343,7 @@ Partial Public Class Form1
             'DB管理クラスの生成
             _dbcl = New GarvaNex.Common.TcDbClassLite
             _dbcl.Password = "YOUR_DB_PASSWORD"
-            _dbcl.FileFullPath = "\Data\DB_KEIKAKUTEIDEN.sdf"
+            _dbcl.FileFullPath = DBFILEPATH
             _dbcl.NewConnection("", "", GarvaNex.Common.TcDbClassLite.FILETYPE.SDF)
 
             'ケン

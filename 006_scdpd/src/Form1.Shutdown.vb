@@ -370,7 +370,7 @@ Partial Public Class Form1
                     'DBから当日の計画停電を見ます
                     Dim tdc As New TcDbClassLite
                     tdc.Password = "YOUR_DB_PASSWORD"
-                    tdc.FileFullPath = "\Data\DB_KEIKAKUTEIDEN.sdf"
+                    tdc.FileFullPath = DBFILEPATH
                     tdc.NewConnection("", "T_SCHEDULE", TcDbClassLite.FILETYPE.SDF)
                     Dim wsql As String = "SELECT * FROM T_SCHEDULE WHERE TS_SCDAY LIKE '" & Now.ToString("MMdd") & "' AND TS_DISC = 'True'"
                     Dim ds = tdc.SelectData(wsql, TcDbClassLite.FILETYPE.SDF, TcDbClassLite.TRN_TYPE.NONE)
