@@ -116,7 +116,7 @@ Partial Public Class Form1
 
             ' 488 is the standard height that btnSize_Click sets. Any other saved height is
             ' reported as the reduced size.
-            If My.Settings.メイン画面高さ = 488 Then
+            If My.Settings.メイン画面高さ = MAINWINDOW_H_MAX Then
                 fms.lblDispSize.Text = "標準"
             Else
                 fms.lblDispSize.Text = "縮小"
@@ -465,14 +465,14 @@ Partial Public Class Form1
 
         ' Any height above 267 counts as standard. The form toggles between 267 (reduced) and 488
         ' (standard), and the button text names the size it will switch to.
-        If Me.Height > 267 Then
+        If Me.Height > MAINWINDOW_H_MIN Then
 
-            Me.Height = 267
+            Me.Height = MAINWINDOW_H_MIN
             btnSize.Text = "標準"
 
         Else
 
-            Me.Height = 488
+            Me.Height = MAINWINDOW_H_MAX
             btnSize.Text = "縮小"
 
         End If

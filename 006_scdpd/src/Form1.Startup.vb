@@ -156,7 +156,7 @@ Partial Public Class Form1
             ' The width is fixed. The height can range from 267 up to the designer height. 267 is
             ' also the threshold btnSize uses to choose between 縮小 and 標準.
             Me.MaximumSize = New Size(Me.Width, Me.Height)
-            Me.MinimumSize = New Size(Me.Width, 267)
+            Me.MinimumSize = New Size(Me.Width, MAINWINDOW_H_MIN)
             rdoList.Checked = True
             IsAutoSave = False
             tspLblBattery.Visible = False
@@ -178,7 +178,7 @@ Partial Public Class Form1
 
             'メイン画面のサイズ設定
             Me.Height = My.Settings.メイン画面高さ
-            If Me.Height > 267 Then
+            If Me.Height > MAINWINDOW_H_MIN Then
                 btnSize.Text = "縮小"
             Else
                 btnSize.Text = "標準"
