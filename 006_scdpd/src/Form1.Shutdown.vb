@@ -323,31 +323,31 @@ Partial Public Class Form1
             ' item. An ID outside 0 to 8 leaves the text as 余力 約 alone.
             Select Case My.Settings.でんき予報対象電力会社ID
                 Case 0
-                    wstr = wstr + ((_pi.PowerInfo(pc).MaxValue - _pi.PowerInfo(pc).NowValue) / 4500).ToString("0.00") + "Kw@人"
+                    wstr = wstr + ((_pi.PowerInfo(pc).MaxValue - _pi.PowerInfo(pc).NowValue) / JINKO).ToString("0.00") + "Kw@人"
                     tsmCCToden.Checked = True
                 Case 1
-                    wstr = wstr + ((_pi.PowerInfo(pc).MaxValue - _pi.PowerInfo(pc).NowValue) / 1170).ToString("0.00") + "Kw@人"
+                    wstr = wstr + ((_pi.PowerInfo(pc).MaxValue - _pi.PowerInfo(pc).NowValue) / JINKO_THK).ToString("0.00") + "Kw@人"
                     tsmCCTohoku.Checked = True
                 Case 2
-                    wstr = wstr + ((_pi.PowerInfo(pc).MaxValue - _pi.PowerInfo(pc).NowValue) / 2097).ToString("0.00") + "Kw@人"
+                    wstr = wstr + ((_pi.PowerInfo(pc).MaxValue - _pi.PowerInfo(pc).NowValue) / JINKO_KEPCO).ToString("0.00") + "Kw@人"
                     tsmCCKanden.Checked = True
                 Case 3
-                    wstr = wstr + ((_pi.PowerInfo(pc).MaxValue - _pi.PowerInfo(pc).NowValue) / 1320).ToString("0.00") + "Kw@人"
+                    wstr = wstr + ((_pi.PowerInfo(pc).MaxValue - _pi.PowerInfo(pc).NowValue) / JINKO_QDEN).ToString("0.00") + "Kw@人"
                     tsmCCQden.Checked = True
                 Case 4
-                    wstr = wstr + ((_pi.PowerInfo(pc).MaxValue - _pi.PowerInfo(pc).NowValue) / 1600).ToString("0.00") + "Kw@人"
+                    wstr = wstr + ((_pi.PowerInfo(pc).MaxValue - _pi.PowerInfo(pc).NowValue) / JINKO_CDEN).ToString("0.00") + "Kw@人"
                     tsmCCChuden.Checked = True
                 Case 5
-                    wstr = wstr + ((_pi.PowerInfo(pc).MaxValue - _pi.PowerInfo(pc).NowValue) / 550).ToString("0.00") + "Kw@人"
+                    wstr = wstr + ((_pi.PowerInfo(pc).MaxValue - _pi.PowerInfo(pc).NowValue) / JINKO_HEPCO).ToString("0.00") + "Kw@人"
                     tsmCCHokuden.Checked = True
                 Case 6
-                    wstr = wstr + ((_pi.PowerInfo(pc).MaxValue - _pi.PowerInfo(pc).NowValue) / 403).ToString("0.00") + "Kw@人"
+                    wstr = wstr + ((_pi.PowerInfo(pc).MaxValue - _pi.PowerInfo(pc).NowValue) / JINKO_YDEN).ToString("0.00") + "Kw@人"
                     tsmCCYonden.Checked = True
                 Case 7
-                    wstr = wstr + ((_pi.PowerInfo(pc).MaxValue - _pi.PowerInfo(pc).NowValue) / 298).ToString("0.00") + "Kw@人"
+                    wstr = wstr + ((_pi.PowerInfo(pc).MaxValue - _pi.PowerInfo(pc).NowValue) / JINKO_RDEN).ToString("0.00") + "Kw@人"
                     tsmCCHokuriku.Checked = True
                 Case 8
-                    wstr = wstr + ((_pi.PowerInfo(pc).MaxValue - _pi.PowerInfo(pc).NowValue) / 755).ToString("0.00") + "Kw@人"
+                    wstr = wstr + ((_pi.PowerInfo(pc).MaxValue - _pi.PowerInfo(pc).NowValue) / JINKO_ENERG).ToString("0.00") + "Kw@人"
                     tsmCCEnergia.Checked = True
             End Select
 
