@@ -117,7 +117,7 @@ Public Class DL_PowerManage
     Private Sub lnkMSPlan_LinkClicked(ByVal sender As Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles lnkMSPlan.LinkClicked
         Try
             Dim fb As New F_Brows()
-            fb.URL = "http://technet.microsoft.com/ja-jp/windows/gg715287"
+            fb.URL = MSPOWERPLANURL
             Dim pt As Point
             ' Opens the page beside this dialog. For example, a dialog at (100, 50) with width 400
             ' places it at (500, 50).

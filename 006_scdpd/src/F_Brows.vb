@@ -56,21 +56,21 @@ Public Class F_Brows
         webMain.WebBrowserShortcutsEnabled = True
 
         Select Case pURL
-            Case "http://www.tepco.co.jp"
+            Case TEPCOURL
                 Text = "東京電力のホームページ"
-            Case "http://www.kepco.co.jp/"
+            Case KEPCOURL
                 Text = "関西電力のホームページ"
-            Case "http://www.tohoku-epco.co.jp"
+            Case THPCOURL
                 Text = "東北電力のホームページ"
-            Case "http://www.kyuden.co.jp/"
+            Case QDENURL
                 Text = "九州電力のホームページ"
-            Case "http://www.chuden.co.jp/"
+            Case CEPCOURL
                 Text = "中部電力のホームページ"
-            Case "http://www.hepco.co.jp/"
+            Case HEPCOURL
                 Text = "北海道電力のホームページ"
-            Case "http://www.yonden.co.jp/"
+            Case YONDENURL
                 Text = "四国電力のホームページ"
-            Case "http://www.rikuden.co.jp/"
+            Case RIKUDENURL
                 Text = "北陸電力のホームページ"
 
             Case Else

@@ -246,39 +246,39 @@ Partial Public Class Form1
                 li.ItemDisplay = "-電力会社HP--"
                 AL.Add(li)
                 li = New ExComboBox.ListData
-                li.ItemValue = "http://www.hepco.co.jp/"
+                li.ItemValue = HEPCOURL
                 li.ItemDisplay = " 北海道"
                 AL.Add(li)
                 li = New ExComboBox.ListData
-                li.ItemValue = "http://www.tohoku-epco.co.jp"
+                li.ItemValue = THPCOURL
                 li.ItemDisplay = " 東　北"
                 AL.Add(li)
                 li = New ExComboBox.ListData
-                li.ItemValue = "http://www.tepco.co.jp"
+                li.ItemValue = TEPCOURL
                 li.ItemDisplay = " 東　京"
                 AL.Add(li)
                 li = New ExComboBox.ListData
-                li.ItemValue = "http://www.chuden.co.jp/"
+                li.ItemValue = CEPCOURL
                 li.ItemDisplay = " 中　部"
                 AL.Add(li)
                 li = New ExComboBox.ListData
-                li.ItemValue = "http://www.rikuden.co.jp/"
+                li.ItemValue = RIKUDENURL
                 li.ItemDisplay = " 北　陸"
                 AL.Add(li)
                 li = New ExComboBox.ListData
-                li.ItemValue = "http://www.kepco.co.jp/"
+                li.ItemValue = KEPCOURL
                 li.ItemDisplay = " 関　西"
                 AL.Add(li)
                 li = New ExComboBox.ListData
-                li.ItemValue = "http://www.energia.co.jp/"
+                li.ItemValue = ENERGIAURL
                 li.ItemDisplay = " 中　国"
                 AL.Add(li)
                 li = New ExComboBox.ListData
-                li.ItemValue = "http://www.yonden.co.jp/"
+                li.ItemValue = YONDENURL
                 li.ItemDisplay = " 四　国"
                 AL.Add(li)
                 li = New ExComboBox.ListData
-                li.ItemValue = "http://www.kyuden.co.jp/"
+                li.ItemValue = QDENURL
                 li.ItemDisplay = " 九　州"
                 AL.Add(li)
                 li = New ExComboBox.ListData
@@ -286,7 +286,7 @@ Partial Public Class Form1
                 li.ItemDisplay = "-関連WEB----"
                 AL.Add(li)
                 li = New ExComboBox.ListData
-                li.ItemValue = "http://setsuden.go.jp/"
+                li.ItemValue = SDGOJPURL
                 li.ItemDisplay = " 節電.go.jp"
                 AL.Add(li)
                 Me.ecmbURL.ItemList = AL
