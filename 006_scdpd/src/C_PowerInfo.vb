@@ -270,24 +270,24 @@ Public Class C_PowerInfo
 
                     ' Row positions are fixed per company layout. A change in a company's file
                     ' shifts every index in its branch.
-                    _PowerInfo(id).Message_J = C_StringConverter.Null2Space(strArray(40))
-                    _PowerInfo(id).Message_E = C_StringConverter.Null2Space(strArray(41))
+                    _PowerInfo(id).Message_J = C_StringConverter.Null2Space(strArray(MESSAGEIDX_J))
+                    _PowerInfo(id).Message_E = C_StringConverter.Null2Space(strArray(MESSAGEIDX_E))
 
                     ' The row read into Message_J picks the file layout. When it holds more than 5
                     ' characters, figures come from the later rows and are also copied into the T
                     ' fields. Otherwise they come from the fixed rows near the top, and the
                     ' message is built by SetTodayMessage.
                     If _PowerInfo(id).Message_J.Length > 5 Then
-                        _PowerInfo(id).MaxValue = C_ValueConverter.Null2Int0(strArray(34).Split(",")(0))
-                        _PowerInfo(id).ExpectValue = C_ValueConverter.Null2Int0(strArray(37).Split(",")(0))
-                        _PowerInfo(id).TimeZone = C_StringConverter.Null2Space(strArray(37).Split(",")(1))
-                        _PowerInfo(id).MaxKeepTimeZone = C_StringConverter.Null2Space(strArray(34).Split(",")(1))
-                        _PowerInfo(id).MaxValueT = C_ValueConverter.Null2Int0(strArray(34).Split(",")(0))
-                        _PowerInfo(id).ExpectValueT = C_ValueConverter.Null2Int0(strArray(37).Split(",")(0))
-                        _PowerInfo(id).TimeZoneT = C_StringConverter.Null2Space(strArray(37).Split(",")(1))
-                        _PowerInfo(id).MaxKeepTimeZoneT = C_StringConverter.Null2Space(strArray(34).Split(",")(1))
-                        _PowerInfo(id).YohoDayT = C_StringConverter.Null2Space(strArray(34).Split(",")(2))
-                        _PowerInfo(id).YohoTimeT = C_StringConverter.Null2Space(strArray(34).Split(",")(3))
+                        _PowerInfo(id).MaxValue = C_ValueConverter.Null2Int0(strArray(MAXTOMORROWPOWER_IDX).Split(",")(0))
+                        _PowerInfo(id).ExpectValue = C_ValueConverter.Null2Int0(strArray(MAXTOMORROWEXPECT_IDX).Split(",")(0))
+                        _PowerInfo(id).TimeZone = C_StringConverter.Null2Space(strArray(MAXTOMORROWEXPECT_IDX).Split(",")(1))
+                        _PowerInfo(id).MaxKeepTimeZone = C_StringConverter.Null2Space(strArray(MAXTOMORROWPOWER_IDX).Split(",")(1))
+                        _PowerInfo(id).MaxValueT = C_ValueConverter.Null2Int0(strArray(MAXTOMORROWPOWER_IDX).Split(",")(0))
+                        _PowerInfo(id).ExpectValueT = C_ValueConverter.Null2Int0(strArray(MAXTOMORROWEXPECT_IDX).Split(",")(0))
+                        _PowerInfo(id).TimeZoneT = C_StringConverter.Null2Space(strArray(MAXTOMORROWEXPECT_IDX).Split(",")(1))
+                        _PowerInfo(id).MaxKeepTimeZoneT = C_StringConverter.Null2Space(strArray(MAXTOMORROWPOWER_IDX).Split(",")(1))
+                        _PowerInfo(id).YohoDayT = C_StringConverter.Null2Space(strArray(MAXTOMORROWPOWER_IDX).Split(",")(2))
+                        _PowerInfo(id).YohoTimeT = C_StringConverter.Null2Space(strArray(MAXTOMORROWPOWER_IDX).Split(",")(3))
                     Else
                         _PowerInfo(id).MaxValue = C_ValueConverter.Null2Int0(strArray(2).Split(",")(0))
                         _PowerInfo(id).ExpectValue = C_ValueConverter.Null2Int0(strArray(5).Split(",")(0))
@@ -300,23 +300,23 @@ Public Class C_PowerInfo
 
                 Case PowerCorpID.KANSAI
 
-                    _PowerInfo(PowerCorpID.KANSAI).Message_J = C_StringConverter.Null2Space(strArray(46))
+                    _PowerInfo(PowerCorpID.KANSAI).Message_J = C_StringConverter.Null2Space(strArray(MESSAGEIDX_J_KEPCO))
                     ' Kansai's file supplies no English message. In the fallback layout,
                     ' SetTodayMessage fills both languages.
                     _PowerInfo(PowerCorpID.KANSAI).Message_E = ""
                     If _PowerInfo(PowerCorpID.KANSAI).Message_J.Length > 5 Then
 
-                        _PowerInfo(PowerCorpID.KANSAI).MaxValue = C_ValueConverter.Null2Int0(strArray(37).Split(",")(0))
-                        _PowerInfo(PowerCorpID.KANSAI).ExpectValue = C_ValueConverter.Null2Int0(strArray(40).Split(",")(0))
-                        _PowerInfo(PowerCorpID.KANSAI).TimeZone = C_StringConverter.Null2Space(strArray(40).Split(",")(1))
-                        _PowerInfo(PowerCorpID.KANSAI).MaxKeepTimeZone = C_StringConverter.Null2Space(strArray(37).Split(",")(1))
-                        _PowerInfo(PowerCorpID.KANSAI).MaxValueT = C_ValueConverter.Null2Int0(strArray(37).Split(",")(0))
-                        _PowerInfo(PowerCorpID.KANSAI).ExpectValueT = C_ValueConverter.Null2Int0(strArray(40).Split(",")(0))
-                        _PowerInfo(PowerCorpID.KANSAI).TimeZoneT = C_StringConverter.Null2Space(strArray(40).Split(",")(1))
-                        _PowerInfo(PowerCorpID.KANSAI).MaxKeepTimeZoneT = C_StringConverter.Null2Space(strArray(37).Split(",")(1))
+                        _PowerInfo(PowerCorpID.KANSAI).MaxValue = C_ValueConverter.Null2Int0(strArray(MAXTOMORROWPOWER_IDX_KEPCO).Split(",")(0))
+                        _PowerInfo(PowerCorpID.KANSAI).ExpectValue = C_ValueConverter.Null2Int0(strArray(MAXTOMORROWEXPECT_IDX_KEPCO).Split(",")(0))
+                        _PowerInfo(PowerCorpID.KANSAI).TimeZone = C_StringConverter.Null2Space(strArray(MAXTOMORROWEXPECT_IDX_KEPCO).Split(",")(1))
+                        _PowerInfo(PowerCorpID.KANSAI).MaxKeepTimeZone = C_StringConverter.Null2Space(strArray(MAXTOMORROWPOWER_IDX_KEPCO).Split(",")(1))
+                        _PowerInfo(PowerCorpID.KANSAI).MaxValueT = C_ValueConverter.Null2Int0(strArray(MAXTOMORROWPOWER_IDX_KEPCO).Split(",")(0))
+                        _PowerInfo(PowerCorpID.KANSAI).ExpectValueT = C_ValueConverter.Null2Int0(strArray(MAXTOMORROWEXPECT_IDX_KEPCO).Split(",")(0))
+                        _PowerInfo(PowerCorpID.KANSAI).TimeZoneT = C_StringConverter.Null2Space(strArray(MAXTOMORROWEXPECT_IDX_KEPCO).Split(",")(1))
+                        _PowerInfo(PowerCorpID.KANSAI).MaxKeepTimeZoneT = C_StringConverter.Null2Space(strArray(MAXTOMORROWPOWER_IDX_KEPCO).Split(",")(1))
 
-                        _PowerInfo(id).YohoDayT = C_StringConverter.Null2Space(strArray(37).Split(",")(2))
-                        _PowerInfo(id).YohoTimeT = C_StringConverter.Null2Space(strArray(37).Split(",")(3))
+                        _PowerInfo(id).YohoDayT = C_StringConverter.Null2Space(strArray(MAXTOMORROWPOWER_IDX_KEPCO).Split(",")(2))
+                        _PowerInfo(id).YohoTimeT = C_StringConverter.Null2Space(strArray(MAXTOMORROWPOWER_IDX_KEPCO).Split(",")(3))
                     Else
                         _PowerInfo(PowerCorpID.KANSAI).MaxValue = C_ValueConverter.Null2Int0(strArray(2).Split(",")(0))
                         _PowerInfo(PowerCorpID.KANSAI).ExpectValue = C_ValueConverter.Null2Int0(strArray(5).Split(",")(0))
@@ -364,21 +364,21 @@ Public Class C_PowerInfo
 
                 Case PowerCorpID.CHUBU
 
-                    _PowerInfo(PowerCorpID.CHUBU).Message_J = C_StringConverter.Null2Space(strArray(72))
-                    _PowerInfo(PowerCorpID.CHUBU).Message_E = C_StringConverter.Null2Space(strArray(73))
+                    _PowerInfo(PowerCorpID.CHUBU).Message_J = C_StringConverter.Null2Space(strArray(MESSAGEIDX_J_CEPCO))
+                    _PowerInfo(PowerCorpID.CHUBU).Message_E = C_StringConverter.Null2Space(strArray(MESSAGEIDX_E_CEPCO))
 
                     If _PowerInfo(PowerCorpID.CHUBU).Message_J.Length > 5 Then
-                        _PowerInfo(PowerCorpID.CHUBU).MaxValue = C_ValueConverter.Null2Int0(strArray(50).Split(",")(0))
-                        _PowerInfo(PowerCorpID.CHUBU).ExpectValue = C_ValueConverter.Null2Int0(strArray(53).Split(",")(0))
-                        _PowerInfo(PowerCorpID.CHUBU).TimeZone = C_StringConverter.Null2Space(strArray(53).Split(",")(1))
-                        _PowerInfo(PowerCorpID.CHUBU).MaxKeepTimeZone = C_StringConverter.Null2Space(strArray(50).Split(",")(1))
-                        _PowerInfo(PowerCorpID.CHUBU).MaxValueT = C_ValueConverter.Null2Int0(strArray(50).Split(",")(0))
-                        _PowerInfo(PowerCorpID.CHUBU).ExpectValueT = C_ValueConverter.Null2Int0(strArray(53).Split(",")(0))
-                        _PowerInfo(PowerCorpID.CHUBU).TimeZoneT = C_StringConverter.Null2Space(strArray(53).Split(",")(1))
-                        _PowerInfo(PowerCorpID.CHUBU).MaxKeepTimeZoneT = C_StringConverter.Null2Space(strArray(50).Split(",")(1))
+                        _PowerInfo(PowerCorpID.CHUBU).MaxValue = C_ValueConverter.Null2Int0(strArray(MAXTOMORROWPOWER_IDX_CEPCO).Split(",")(0))
+                        _PowerInfo(PowerCorpID.CHUBU).ExpectValue = C_ValueConverter.Null2Int0(strArray(MAXTOMORROWEXPECT_IDX_CEPCO).Split(",")(0))
+                        _PowerInfo(PowerCorpID.CHUBU).TimeZone = C_StringConverter.Null2Space(strArray(MAXTOMORROWEXPECT_IDX_CEPCO).Split(",")(1))
+                        _PowerInfo(PowerCorpID.CHUBU).MaxKeepTimeZone = C_StringConverter.Null2Space(strArray(MAXTOMORROWPOWER_IDX_CEPCO).Split(",")(1))
+                        _PowerInfo(PowerCorpID.CHUBU).MaxValueT = C_ValueConverter.Null2Int0(strArray(MAXTOMORROWPOWER_IDX_CEPCO).Split(",")(0))
+                        _PowerInfo(PowerCorpID.CHUBU).ExpectValueT = C_ValueConverter.Null2Int0(strArray(MAXTOMORROWEXPECT_IDX_CEPCO).Split(",")(0))
+                        _PowerInfo(PowerCorpID.CHUBU).TimeZoneT = C_StringConverter.Null2Space(strArray(MAXTOMORROWEXPECT_IDX_CEPCO).Split(",")(1))
+                        _PowerInfo(PowerCorpID.CHUBU).MaxKeepTimeZoneT = C_StringConverter.Null2Space(strArray(MAXTOMORROWPOWER_IDX_CEPCO).Split(",")(1))
 
-                        _PowerInfo(id).YohoDayT = C_StringConverter.Null2Space(strArray(50).Split(",")(2))
-                        _PowerInfo(id).YohoTimeT = C_StringConverter.Null2Space(strArray(50).Split(",")(3))
+                        _PowerInfo(id).YohoDayT = C_StringConverter.Null2Space(strArray(MAXTOMORROWPOWER_IDX_CEPCO).Split(",")(2))
+                        _PowerInfo(id).YohoTimeT = C_StringConverter.Null2Space(strArray(MAXTOMORROWPOWER_IDX_CEPCO).Split(",")(3))
 
                     Else
                         _PowerInfo(PowerCorpID.CHUBU).MaxValue = C_ValueConverter.Null2Int0(strArray(2).Split(",")(0))
@@ -405,22 +405,22 @@ Public Class C_PowerInfo
 
             Select Case id
                 Case PowerCorpID.KANSAI
-                    start_row = 49
+                    start_row = PDATAIDX_KANSAI_START
                 Case PowerCorpID.QSHUU
-                    start_row = 8
+                    start_row = PDATAIDX_Q_START
                 Case PowerCorpID.CHUBU
-                    start_row = 76
+                    start_row = PDATAIDX_C_START
                     ' Chubu's scan always starts at this fixed row instead of the file's last row.
                     ' If the file has fewer rows, the index fails and the empty Catch ends the
                     ' update.
-                    max_row = 315
+                    max_row = PDATAIDX_C_END
                 Case PowerCorpID.HOKKAIDO
-                    start_row = 8
+                    start_row = PDATAIDX_H_START
                 Case PowerCorpID.SHIKOKU
-                    start_row = 8
+                    start_row = PDATAIDX_Y_START
                 Case Else
                     ' Tokyo, Tohoku, Hokuriku and Chugoku readings start at this row.
-                    start_row = 44
+                    start_row = PDATAIDX_START
             End Select
 
             ' Scans upward from the last row, so NowValue ends up from the newest row whose third
