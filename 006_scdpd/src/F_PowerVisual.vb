@@ -936,10 +936,10 @@ Public Class F_PowerVisual
 
             '縮小プレビュー指示のボタンがクリックされた場合
             If _MapWindowMode = MapWindowSize.Normal Then
-                Me.Width = 146
-                Me.Height = 150
-                Me.picMap.Width = 142
-                Me.picMap.Height = 146
+                Me.Width = MAPWINDOW_W_MIN
+                Me.Height = MAPWINDOW_H_MIN
+                Me.picMap.Width = MAPPIC_W_MIN
+                Me.picMap.Height = MAPPIC_H_MIN
                 Me.btnZoom.Location = New System.Drawing.Point(3, 3)
                 Me.btnClose.Location = New System.Drawing.Point(btnZoom.Location.X + btnZoom.Width + 2, 2)
                 Me.cbxBackTrance.Location = New System.Drawing.Point(btnZoom.Location.X, btnZoom.Location.Y + btnZoom.Height + 2)
@@ -960,10 +960,10 @@ Public Class F_PowerVisual
                 My.Settings.PowerVisualLocation_Y = Me.Location.Y
                 My.Settings.PowerVisual_SizeMode = 1
                 My.Settings.Save()
-                Me.Width = 438 '438w 451H   146w150h
-                Me.Height = 451
-                Me.picMap.Width = 434
-                Me.picMap.Height = 447
+                Me.Width = MAPWINDOW_W_NML '438w 451H   146w150h
+                Me.Height = MAPWINDOW_H_NML
+                Me.picMap.Width = MAPPIC_W_NML
+                Me.picMap.Height = MAPPIC_H_NML
                 ' Centers the zoom button: 438 / 2 - 37 / 2 = 200.5, which becomes 200 when
                 ' converted to Integer.
                 Me.btnZoom.Location = New System.Drawing.Point(Me.Width / 2 - btnZoom.Width / 2, 2)
@@ -976,19 +976,19 @@ Public Class F_PowerVisual
                 ' Moves the enlarged window so its lower-right corner stays where the compact one
                 ' was (x - 292, y - 301), kept within 1 and the working area. For example, a
                 ' compact window at x = 1500 opens at 1208.
-                If (x + 146 - 438) < 1 Then
+                If (x + MAPWINDOW_W_MIN - MAPWINDOW_W_NML) < 1 Then
                     x = 1
-                ElseIf (x + 146 - 438 + 438) > My.Computer.Screen.WorkingArea.Width Then
-                    x = My.Computer.Screen.WorkingArea.Width - 438
+                ElseIf (x + MAPWINDOW_W_MIN - MAPWINDOW_W_NML + MAPWINDOW_W_NML) > My.Computer.Screen.WorkingArea.Width Then
+                    x = My.Computer.Screen.WorkingArea.Width - MAPWINDOW_W_NML
                 Else
-                    x = x + 146 - 438
+                    x = x + MAPWINDOW_W_MIN - MAPWINDOW_W_NML
                 End If
-                If (y + 150 - 451) < 1 Then
+                If (y + MAPWINDOW_H_MIN - MAPWINDOW_H_NML) < 1 Then
                     y = 1
-                ElseIf (y + 150 - 451 + 451) > My.Computer.Screen.WorkingArea.Height Then
-                    y = My.Computer.Screen.WorkingArea.Height - 451
+                ElseIf (y + MAPWINDOW_H_MIN - MAPWINDOW_H_NML + MAPWINDOW_H_NML) > My.Computer.Screen.WorkingArea.Height Then
+                    y = My.Computer.Screen.WorkingArea.Height - MAPWINDOW_H_NML
                 Else
-                    y = y + 150 - 451
+                    y = y + MAPWINDOW_H_MIN - MAPWINDOW_H_NML
                 End If
 
                 Me.Location = New Point(x, y)
