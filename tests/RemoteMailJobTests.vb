@@ -96,16 +96,19 @@ Public Class RemoteMailJobTests
         End Using
     End Sub
 
-    ' A KT_POFF for another host is not read; one from an address not allowed is logged and left on the server.
+    ' A KT_POFF for another host is not read; one from an address not allowed (one that only holds the allowed
+    ' address too) is logged and left on the server.
     <Fact>
     Public Sub AnotherHostsOrAStrangersMailIsLeft()
-        Using env As New ProgramEnv(), server As New Pop3Responder(Mail("boss@example.com", "KT_POFF pc02"), Mail("someone@example.net", "KT_POFF pc01"))
+        Using env As New ProgramEnv(), server As New Pop3Responder(Mail("boss@example.com", "KT_POFF pc02"), Mail("someone@example.net", "KT_POFF pc01"),
+                                                                   Mail("Big <bigboss@example.com>", "KT_POFF pc01"))
             Configure(server)
             Dim said As New List(Of String)
             PollOnce(server, said)
-            Assert.Equal({"someone@example.net|KT_POFF pc01"}, DbManagementTests.Sql(env, "SELECT TM_FROM, TM_SUBJECT FROM T_MAILLOG"))
+            Assert.Equal({"someone@example.net|KT_POFF pc01", "Big <bigboss@example.com>|KT_POFF pc01"},
+                         DbManagementTests.Sql(env, "SELECT TM_FROM, TM_SUBJECT FROM T_MAILLOG"))
             Assert.DoesNotContain("RETR 1", server.Commands)
-            Assert.Equal(2, server.Messages.Count)
+            Assert.Equal(3, server.Messages.Count)
             Assert.DoesNotContain(said, Function(s) s.StartsWith("待ち処理"))
         End Using
     End Sub

@@ -485,7 +485,8 @@ Partial Public Class Form1
                         If a = "" Then
                             Exit For
                         End If
-                        If from.Contains(a) Then
+                        ' the sender's address itself (inside <> when a name comes first), not any text that holds it
+                        If from.Substring(from.LastIndexOf("<"c) + 1).Trim().TrimEnd(">"c) = a Then
                             mi.MailData.Delete()
 
                             If Now.Subtract(dt.Value).TotalSeconds <= CDbl(IIf(My.Settings.メール問合間隔 > 600, My.Settings.メール問合間隔, 600)) Then
