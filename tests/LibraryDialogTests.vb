@@ -150,11 +150,13 @@ Public Class LibraryDialogTests
         uninstall.SetValue("scdpdvalue", "x")
         Registry.ClassesRoot.CreateSubKey(".scdpd").SetValue("", "scdpdfile")
         Registry.ClassesRoot.CreateSubKey("scdpdfile\shell\open\command").SetValue("", "/usr/bin/scdpd ""%1""")
+        Registry.ClassesRoot.CreateSubKey("scdpdfile\shell\edit\command").SetValue("", """/opt/plan tools/scdpd"" -e ""%1""")
 
         Dim apl As New C_AplList()
         Assert.Equal({"scdpd"}, apl.SUBKEYNAMES)
         Assert.Equal({"scdpd 1.0"}, apl.APLNAMES)
-        Assert.Equal("/usr/bin/scdpd ""%1""", C_AplList.GetAplPath("plan.scdpd"))
+        Assert.Equal("/usr/bin/scdpd", C_AplList.GetAplPath("plan.scdpd"))   ' the command line's EXE, without its arguments
+        Assert.Equal("/opt/plan tools/scdpd", C_AplList.FindAssociatedExecutableFile("plan.scdpd", "edit"))
         Assert.Equal("", C_AplList.GetAplPath("plan.none"))
         Assert.Equal("対応アプリ無", Assert.ThrowsAny(Of Exception)(Function() C_AplList.FindAssociatedExecutableFile("plan.scdpd", "print")).Message)
     End Sub

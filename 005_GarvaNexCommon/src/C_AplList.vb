@@ -128,9 +128,10 @@ Public Class C_AplList
         If wkAplKey Is Nothing Then
             Throw New Exception("対応アプリ無")
         End If
-        ' The default value is the full command line. It may carry quotes and arguments as
-        ' well as the EXE path.
+        ' The default value is the full command line. The EXE path is its first part, inside
+        ' quotes when it has them, before the arguments.
         associatedExe = wkAplKey.GetValue("")
+        associatedExe = If(associatedExe.StartsWith(""""), associatedExe.Split(""""c)(1), associatedExe.Split(" "c)(0))
         wkAplKey.Close()
         Return associatedExe
     End Function
