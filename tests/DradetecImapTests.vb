@@ -130,12 +130,16 @@ Public Class DradetecImapTests
             client.Close()
         End Using
         Using server As New ImapResponder(First)
-            server.Capabilities = "IMAP4rev1 STARTTLS"
+            server.Capabilities = "* CAPABILITY IMAP4rev1 STARTTLS"
             Dim client As ImapClient = NewClient(server, "secret")
             client.AuthenticationProtocol = AuthenticationProtocols.TLS
             Assert.False(client.Connect())                       ' BAD to STARTTLS: no login in plain text
             Assert.Equal({"CAPABILITY", "STARTTLS"}, server.Commands)
             client.AuthenticationProtocol = AuthenticationProtocols.None
+            Assert.True(client.Connect())
+            client.Close()
+            server.Capabilities = "* capability IMAP4rev1"            ' a reply in lower case: no STARTTLS found, stays plain
+            client.AuthenticationProtocol = AuthenticationProtocols.TryTLS
             Assert.True(client.Connect())
             client.Close()
         End Using

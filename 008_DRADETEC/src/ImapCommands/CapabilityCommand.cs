@@ -49,6 +49,7 @@ namespace ImapCommands
 			if (Command is StartTlsCommand) kind = "STARTTLS";
 
 			if (kind == null) return Processing.ProcessingStage.NotApplicable;
+			if (capabilitylist == null) return Processing.ProcessingStage.Unavailable;
 
 			foreach (string capability in capabilitylist)
 			{
